@@ -64,6 +64,8 @@ Public Module MRegistry
         Warnings = 2
         Information = 3
         All = 4
+        ' Debug output is part of All.
+        Debug = 4
 
     End Enum
 

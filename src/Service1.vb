@@ -35,6 +35,9 @@ Public Class Service1
 
     Private connected As Boolean = False
 
+    ' Mono reports no interactive session at all: there, only a process started by mono-service is a service.
+    Private Shared ReadOnly UserInteractive As Boolean = Environment.UserInteractive OrElse (Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not Environment.GetCommandLineArgs()(0).EndsWith("mono-service.exe"))
+
     ''' <summary>
     ''' Displayname der Servicesnitzstelle, die gerade von ScanGW instanziiert wurde
     ''' </summary>
@@ -79,7 +82,7 @@ Public Class Service1
         Dim args() As String = Environment.GetCommandLineArgs()
 
         ' Interactive UserMode
-        If Environment.UserInteractive Then
+        If UserInteractive Then
             ' The SAP COM check runs first because an unhandled SAP exception may otherwise
             ' surface at Environment.Exit. A failure only warns and does not stop the program.
             Try   ' do the SAP check immediately bfore anything else is executed (because unhandled SAP exception may occur on Environment.Exit()
@@ -324,7 +327,7 @@ Public Class Service1
             Log("Service not licenced. Service stopped")
             ' When the program runs as a service, End stops the process at once. In the console,
             ' the service is stopped through ServiceBase instead.
-            If Environment.UserInteractive Then
+            If UserInteractive Then
                 Me.Stop()
             Else
                 End
@@ -341,7 +344,7 @@ Public Class Service1
             System.Diagnostics.EventLog.WriteEntry(sSource, displayServiceName & ":" & pMessage)
         End If
 
-        If Environment.UserInteractive Then
+        If UserInteractive Then
             Console.WriteLine(pMessage)
         End If
 

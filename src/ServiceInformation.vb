@@ -127,7 +127,7 @@ Public Class ServiceInformation
 
         If doesservicexists = False Then
             ' The new service is registered to run this same executable.
-            Dim path As String = Process.GetCurrentProcess().MainModule.FileName
+            Dim path As String = GetType(ServiceInformation).Assembly.Location
 
             ' Quotes are removed only for the sc argument, so the name cannot close the quoted
             ' string early. The registry key below still uses the name as passed.
