@@ -413,9 +413,10 @@ Public Class Service1
     ' raised by the autodiscoverer if a scanner is detected
     Private Sub _ethSystemDiscoverer_SystemDiscovered(ByVal systemInfo As EthSystemDiscoverer.SystemInfo) Handles _ethSystemDiscoverer.SystemDiscovered
         Log("eth:" & systemInfo.ToString)
-        ' The upper-cased discovery text must equal a configured identifier exactly, so only
-        ' scanners listed there get connected.
-        If MRegistry.ScannerIdentifiers.IndexOf(systemInfo.ToString.ToUpper) >= 0 Then
+        ' The discovery text must equal a configured identifier, ignoring case (a name taken from the
+        ' discovered list keeps its case, and Mono's registry lowers it), so only scanners listed
+        ' there get connected.
+        If MRegistry.ScannerIdentifiers.Exists(Function(id) id.ToUpper = systemInfo.ToString.ToUpper) Then
             Connect(systemInfo)
         End If
     End Sub
@@ -423,7 +424,7 @@ Public Class Service1
     ' raised by the autodiscoverer if a scanner is detected
     Private Sub _serSystemDiscoverer_SystemDiscovered(ByVal systemInfo As SerSystemDiscoverer.SystemInfo) Handles _serSystemDiscoverer.SystemDiscovered
         Log("ser:" & systemInfo.ToString)
-        If MRegistry.ScannerIdentifiers.IndexOf(systemInfo.ToString.ToUpper) >= 0 Then
+        If MRegistry.ScannerIdentifiers.Exists(Function(id) id.ToUpper = systemInfo.ToString.ToUpper) Then
             Connect(systemInfo)
         End If
     End Sub

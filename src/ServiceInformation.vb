@@ -194,7 +194,7 @@ Public Class ServiceInformation
 
             ' Stored as the enum name, e.g. "BatchInput", which ConvertServiceAccess maps back
             ' when reading.
-            scannerkey.SetValue("access", pScanners(i).Access, RegistryValueKind.String)
+            scannerkey.SetValue("access", pScanners(i).Access.ToString(), RegistryValueKind.String)
 
             rootkey.Flush()
             scannerkey.Close()
