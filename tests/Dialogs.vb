@@ -3,7 +3,8 @@ Imports System.Threading
 
 ''' <summary>
 ''' Answers the modal windows that a job opens, one step each, in order, as a user would: a step
-''' acts on the topmost modal window once it is a new one (or one come back to after another).
+''' acts on the topmost modal window once it is another one than the last step's, or the last
+''' step's action on it has ended.
 ''' Each window a step met is recorded in Seen (a message box by its message, others by title).
 ''' </summary>
 Public Class Dialogs
@@ -20,7 +21,7 @@ Public Class Dialogs
         Dim known As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
         worker = New Thread(Sub()
                                 Dim last As Form = Nothing
-                                Dim sawOther As Boolean = False
+                                Dim lastDone As Boolean = True
                                 While running AndAlso steps.Count > 0
                                     Thread.Sleep(150)
                                     Dim top As Form = Nothing
@@ -29,16 +30,21 @@ Public Class Dialogs
                                     Catch ex As InvalidOperationException
                                     End Try
                                     If top Is Nothing Then Continue While
-                                    If top IsNot last Then sawOther = True
-                                    If top Is last AndAlso Not sawOther Then Continue While
+                                    If top Is last AndAlso Not lastDone Then Continue While
                                     Dim stepAction = steps.Dequeue()
                                     SyncLock Seen
                                         Seen.Add(Text(top))
                                     End SyncLock
                                     last = top
-                                    sawOther = False
+                                    lastDone = False
                                     Dim target = top
-                                    target.BeginInvoke(Sub() stepAction(target))
+                                    target.BeginInvoke(Sub()
+                                                           Try
+                                                               stepAction(target)
+                                                           Finally
+                                                               lastDone = True
+                                                           End Try
+                                                       End Sub)
                                 End While
                             End Sub)
         worker.IsBackground = True

@@ -36,4 +36,79 @@ Public Class WindowTests
             DeleteService(info.ServiceName)
         End Try
     End Sub
+
+    <Test>
+    Public Sub ServiceChoiceRunsOrConfiguresTheChosenService()
+        Dim info As New ServiceInformation("SCANGWCHOICE", MRegistry.ELogLevel.All, New List(Of Scanner), "Choice", EServiceAccess.BatchInput, "", "", "")
+        Try
+            Dialogs.WaitFor(Function() Service1.IsInstalled())
+            Dim frm As New FormServiceChoice
+            Using d As New Dialogs(Dialogs.Click("Run in console"))
+                Assert.That(frm.ShowDialog(), [Is].EqualTo(DialogResult.Yes))
+            End Using
+            Assert.That(frm.Tag, [Is].EqualTo("SCANGWCHOICE"))
+            Using d As New Dialogs(Dialogs.Click("Configuration"))
+                Assert.That(New FormServiceChoice().ShowDialog(), [Is].EqualTo(DialogResult.No))
+            End Using
+            Using d As New Dialogs(Dialogs.Click("Quit"))
+                Assert.That(New FormServiceChoice().ShowDialog(), [Is].EqualTo(DialogResult.Cancel))
+            End Using
+        Finally
+            DeleteService("SCANGWCHOICE")
+        End Try
+    End Sub
+
+    Private Shared Function FillSapAccess(user As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim frm = CType(f, FormAddSapAccess)
+                   frm.TextBoxApplicationServer.Text = "127.0.0.1"
+                   frm.TextBoxUser.Text = user
+                   frm.TextBoxPassword.Text = "secret"
+                   frm.ButtonSave.PerformClick()
+               End Sub
+    End Function
+
+    Private Shared Function SelectProfile(index As Integer, button As String) As Action(Of Form)
+        Return Sub(f)
+                   CType(f, FormSapAccess).ListBoxSapAccess.SelectedIndex = index
+                   Dialogs.Click(button)(f)
+               End Sub
+    End Function
+
+    <Test>
+    Public Sub SapAccessAddsEditsAndDeletesProfiles()
+        Dim folder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "TELMEDOR", "ScanGW")
+        Dim frm As New FormBatchInput
+        Using d As New Dialogs(Dialogs.Click("Edit SAP Access"), Dialogs.Click("Add"), FillSapAccess("ANNA"), Dialogs.Click("Add"), FillSapAccess("BERT"),
+                               SelectProfile(0, "Edit"), FillSapAccess("CARL"), SelectProfile(1, "Delete"), Dialogs.Click("Close"), Dialogs.Click("Quit"))
+            frm.ShowDialog(New Scanner With {.ScannerId = "SAPTEST"})
+            Assert.That(d.Done)
+        End Using
+        Dim files = Directory.GetFiles(folder, "*.sapc")
+        Try
+            Assert.That(files.Length, [Is].EqualTo(1))
+            Assert.That(frm.ComboBox1.Items.Cast(Of String), [Is].EqualTo({" - " & Sap.SapConfig.LoadFromFile(files(0)).Suser}))
+            Assert.That({"CARL", "BERT"}, Has.Member(Sap.SapConfig.LoadFromFile(files(0)).Suser))
+        Finally
+            Array.ForEach(files, AddressOf File.Delete)
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub GlobalParametersChangeAndResetTheRfcName()
+        Dim frm As New FormGlobalParameters
+        frm.Show()
+        Try
+            frm.ListBoxParameters.SelectedItem = "CALL_TRANSACTION_FROM_TABLE = CALL_TRANSACTION_FROM_TABLE"
+            frm.TextBoxValue.Text = "Z_CALL_TRANSACTION"
+            frm.ButtonSet.PerformClick()
+            Assert.That(MRegistry.GetGlobalParameter(MRegistry.GlobalParameter.CALL_TRANSACTION_FROM_TABLE), [Is].EqualTo("Z_CALL_TRANSACTION"))
+            Assert.That(frm.ListBoxParameters.SelectedItem, [Is].EqualTo("CALL_TRANSACTION_FROM_TABLE = Z_CALL_TRANSACTION"))
+            frm.ButtonDefault.PerformClick()
+            Assert.That(MRegistry.GetGlobalParameter(MRegistry.GlobalParameter.CALL_TRANSACTION_FROM_TABLE), [Is].EqualTo("CALL_TRANSACTION_FROM_TABLE"))
+        Finally
+            MRegistry.DeleteGlobalParameter("CALL_TRANSACTION_FROM_TABLE")
+            frm.Close()
+        End Try
+    End Sub
 End Class

@@ -49,7 +49,10 @@ Namespace Global.System.ServiceProcess
 
         Private Function RunningProcess() As Process
             Try
-                Return Process.GetProcessById(CInt(File.ReadAllText(LockFile).Trim()))
+                Dim p As Process = Process.GetProcessById(CInt(File.ReadAllText(LockFile).Trim()))
+                ' A service process that has ended but is not yet reaped (state Z) runs no longer.
+                If File.ReadAllText("/proc/" & p.Id & "/stat").Split(")"c).Last().Trim().StartsWith("Z") Then Return Nothing
+                Return p
             Catch ex As Exception
                 Return Nothing
             End Try
@@ -63,11 +66,16 @@ Namespace Global.System.ServiceProcess
         End Property
 
         ' The service name goes to OnStart as its first argument, as a start parameter does on Windows.
+        ' A Windows service has no access to the user's desktop, so the service gets no display:
+        ' a window it opens fails there as it does on Windows, instead of waiting unseen for an answer.
         Public Sub Start()
             Dim entry As String = Path.Combine(Table, _name & ".service")
             If Not File.Exists(entry) Then Throw New InvalidOperationException("Service " & _name & " was not found.")
             If Status = ServiceControllerStatus.Running Then Throw New InvalidOperationException("Service " & _name & " is running.")
-            Process.Start("mono-service", "-l:""" & LockFile & """ """ & File.ReadAllText(entry).Trim() & """ """ & _name & """").WaitForExit()
+            Dim host As New ProcessStartInfo("mono-service", "-l:""" & LockFile & """ """ & File.ReadAllText(entry).Trim() & """ """ & _name & """")
+            host.UseShellExecute = False
+            host.EnvironmentVariables.Remove("DISPLAY")
+            Process.Start(host).WaitForExit()
         End Sub
 
         ' SIGTERM makes mono-service call OnStop and end.
