@@ -111,4 +111,34 @@ Public Class WindowTests
             frm.Close()
         End Try
     End Sub
+
+    <Test>
+    Public Sub LicenceEntryIsStoredAndRefusedAndAboutShowsIt()
+        Dim root = Registry.LocalMachine.CreateSubKey("SOFTWARE\TELMEDOR\ScanGW\")
+        Dim kunde As String = Nothing
+        Dim key As String
+        Using d As New Dialogs(Sub(f)
+                                   Dim frm = CType(f, FormLicence)
+                                   frm.TextBoxKunde.Text = "4711"
+                                   frm.TextBoxKundeName.Text = "ACME"
+                                   frm.TextBoxLicenseKey.Text = "0123456789ABCDEF0123456789ABCDEF"
+                                   frm.ButtonActivate.PerformClick()
+                               End Sub)
+            key = New FormLicence().ShowDialog(kunde, "SCANGWLIC")
+        End Using
+        Try
+            Assert.That({key, kunde}, [Is].EqualTo({"0123456789ABCDEF0123456789ABCDEF", "4711"}))
+            Assert.That({MRegistry.LicenceKey, MRegistry.Kunde, MRegistry.KundeName}, [Is].EqualTo({key, "4711", "ACME"}))
+            Assert.That(Lizenz.Licensed, [Is].False)
+            Dim about As New formAbout
+            about.Show()
+            Assert.That(about.LabelCompany.Text, [Is].EqualTo("Customer: ACME"))
+            Assert.That(about.LabelLicense.Text, Does.StartWith("License:  valid until"))
+            about.Close()
+        Finally
+            For Each name In {"licencekey", "CIDK", "costumer"}
+                root.DeleteValue(name, False)
+            Next
+        End Try
+    End Sub
 End Class
