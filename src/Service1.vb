@@ -475,9 +475,6 @@ Public Class Service1
             Log("(eth):Connect to " & pScanner.ScannerId & " successful")
         Catch ex As Exception
             Log("(eth):Connect to " & pScanner.ScannerId & " failed, " & ex.Message & vbNewLine & ex.StackTrace)
-            ' Called without an id, this clears every connector, system and scanner name, not only
-            ' the one that just failed.
-            CleanupConnection()
             connected = False
         End Try
     End Sub
@@ -521,7 +518,6 @@ Public Class Service1
             Log("(eth):Connect successful")
         Catch ex As Exception
             Log("(eth):Connect failed, " & ex.Message & vbNewLine & ex.StackTrace)
-            CleanupConnection()
             connected = False
         End Try
     End Sub
@@ -551,7 +547,6 @@ Public Class Service1
             Me._results.Add(_result)
         Catch ex As Exception
             Log("(ser):Connect failed")
-            CleanupConnection()
             connected = False
         End Try
     End Sub
