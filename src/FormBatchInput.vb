@@ -58,7 +58,12 @@ Public Class FormBatchInput
 
     Private Sub btnImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImport.Click
         ' OpenFileDialog needs an STA thread, so the import runs on its own thread. bdcd and the
-        ' grid are touched only through Invoke.
+        ' grid are touched only through Invoke. Mono's X11 driver has one caret for all threads
+        ' and crashes when two threads draw it; apartments mean nothing there, so it stays here.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            OpenFileDialog()
+            Return
+        End If
         Dim LThread As Threading.Thread = New Threading.Thread(AddressOf OpenFileDialog)
         LThread.SetApartmentState(Threading.ApartmentState.STA)
         LThread.Start()

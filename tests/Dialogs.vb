@@ -13,6 +13,7 @@ Public Class Dialogs
     Public ReadOnly Seen As New List(Of String)
     Private ReadOnly worker As Thread
     Private running As Boolean = True
+    Private failure As Exception
 
     Public Sub New(ParamArray pSteps() As Action(Of Form))
         For Each s In pSteps
@@ -22,7 +23,8 @@ Public Class Dialogs
         worker = New Thread(Sub()
                                 Dim last As Form = Nothing
                                 Dim lastDone As Boolean = True
-                                While running AndAlso steps.Count > 0
+                                Dim deadline = Now.AddSeconds(60)
+                                While running AndAlso (steps.Count > 0 OrElse Not lastDone OrElse failure IsNot Nothing)
                                     Thread.Sleep(150)
                                     Dim top As Form = Nothing
                                     Try
@@ -30,17 +32,28 @@ Public Class Dialogs
                                     Catch ex As InvalidOperationException
                                     End Try
                                     If top Is Nothing Then Continue While
+                                    If failure Is Nothing AndAlso Now > deadline Then failure = New TimeoutException("No step for " & Text(top))
+                                    If failure IsNot Nothing Then
+                                        ' A step went wrong: close what is left so that the test ends and fails.
+                                        Dim stale = top
+                                        stale.BeginInvoke(Sub() stale.Close())
+                                        Continue While
+                                    End If
                                     If top Is last AndAlso Not lastDone Then Continue While
+                                    If steps.Count = 0 Then Continue While
                                     Dim stepAction = steps.Dequeue()
                                     SyncLock Seen
                                         Seen.Add(Text(top))
                                     End SyncLock
                                     last = top
                                     lastDone = False
+                                    deadline = Now.AddSeconds(60)
                                     Dim target = top
                                     target.BeginInvoke(Sub()
                                                            Try
                                                                stepAction(target)
+                                                           Catch ex As Exception
+                                                               failure = ex
                                                            Finally
                                                                lastDone = True
                                                            End Try
@@ -105,5 +118,6 @@ Public Class Dialogs
     Public Sub Dispose() Implements IDisposable.Dispose
         running = False
         worker.Join()
+        If failure IsNot Nothing Then Throw New AssertionException("A dialog step failed: " & failure.Message, failure)
     End Sub
 End Class
