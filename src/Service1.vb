@@ -486,9 +486,9 @@ Public Class Service1
         connected = True
         Try
 
-            ' Discovery can report the same scanner more than once, and this check stops a second
-            ' connection under the same name.
-            If Me._scannerNames.Contains(pSystemInfo.ToString) Then
+            ' Discovery can report the same scanner more than once, and a manual connection may hold it
+            ' already: this check, ignoring case as the discovery handlers do, stops a second connection.
+            If Me._scannerNames.Exists(Function(n) n.ToUpper = pSystemInfo.ToString.ToUpper) Then
                 Log("(eth):Already connected to " & pSystemInfo.ToString)
                 connected = False
                 Return

@@ -78,11 +78,12 @@ Friend Class ServiceRun
         Return lines()
     End Function
 
-    ''' <summary>The scanner stand-in reads this text; the log lines of the scan, once one contains this text.</summary>
-    Public Function Scan(scanner As Process, text As String, last As String) As String()
+    ''' <summary>The scanner stand-in reads this text; the log lines of the scan and of the pause (ms) after it, once one contains this text.</summary>
+    Public Function Scan(scanner As Process, text As String, last As String, Optional pause As Integer = 0) As String()
         Return Until(Sub()
                          scanner.StandardInput.WriteLine(text)
                          scanner.StandardInput.Flush()
+                         Threading.Thread.Sleep(pause)
                      End Sub, last)
     End Function
 
@@ -153,18 +154,28 @@ Public Class ScannerTests
     End Sub
 
     ' Mono's registry lowers the configured name, discovery reports the scanner's own: they match ignoring case.
+    ' A scanner set up by hand within the discovery ports is connected once, so each scan is sent once.
     <Test>
     Public Sub DiscoveryConnectsAConfiguredScannerOnceAndMatchesItsScansIgnoringCase()
         Dim scn As New Scanner With {.ScannerId = "SCN-B", .Access = EServiceAccess.WebService, .WebService = "http://127.0.0.1:2369/"}
-        Using run As New ServiceRun("SCANGWDISCOVER", scn)
-            Environment.SetEnvironmentVariable("DATAMAN_DISCOVERY_PORTS", "2354,2355")
+        Dim manual As New Scanner With {.ScannerId = "SCN-C", .IpAddress = "127.0.0.1", .Port = "2356", .Access = EServiceAccess.WebService, .WebService = "http://127.0.0.1:2357/"}
+        Using run As New ServiceRun("SCANGWDISCOVER", scn, manual)
+            Environment.SetEnvironmentVariable("DATAMAN_DISCOVERY_PORTS", "2356,2354,2355")
             Dim scanner = run.Start("Scanner", "ScannerStandIn.exe", "SCN-B 2354")
             run.Start("Scanner", "ScannerStandIn.exe", "SCN-X 2355")
+            Dim scannerC = run.Start("Scanner", "ScannerStandIn.exe", "SCN-C 2356")
+            run.Start("ZScanTx", "ZScanTxStandIn.exe", "2357")
+            run.Until(Sub() MRegistry.ManualScanners.ForEach(Sub(s) run.Call("ConnectManual", s)), "(eth):Connect to")
             Dim discoverer As New EthSystemDiscoverer
             GetType(Service1).GetProperty("_ethSystemDiscoverer", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(run.Service, discoverer)
-            Assert.That(run.Until(AddressOf discoverer.Discover, "eth:SCN-X"), [Is].EqualTo({"eth:SCN-B", "(eth):Trying to connect...", "(eth):Connect successful", "eth:SCN-X"}))
-            Assert.That(run.Until(AddressOf discoverer.Discover, "eth:SCN-X"), [Is].EqualTo({"eth:SCN-B", "(eth):Trying to connect...", "(eth):Already connected to SCN-B", "eth:SCN-X"}))
-            Assert.That(run.Field(Of List(Of String))("_scannerNames"), [Is].EqualTo({"SCN-B"}))
+            Assert.That(run.Until(AddressOf discoverer.Discover, "eth:SCN-X"), [Is].EqualTo({"eth:SCN-C", "(eth):Trying to connect...", "(eth):Already connected to SCN-C",
+                                                                                           "eth:SCN-B", "(eth):Trying to connect...", "(eth):Connect successful", "eth:SCN-X"}))
+            Assert.That(run.Until(AddressOf discoverer.Discover, "eth:SCN-X"), [Is].EqualTo({"eth:SCN-C", "(eth):Trying to connect...", "(eth):Already connected to SCN-C",
+                                                                                           "eth:SCN-B", "(eth):Trying to connect...", "(eth):Already connected to SCN-B", "eth:SCN-X"}))
+            Assert.That(run.Field(Of List(Of String))("_scannerNames"), [Is].EqualTo({"scn-c", "SCN-B"}))
+            ' A second connection would bring a second copy of the scan within the second waited here.
+            Assert.That(run.Scan(scannerC, "C-1", "Check:", 1000), [Is].EqualTo({"ID:1;scan:C-1", "Transmitting to server... (via webservice)",
+                                                                               "Transmission successful.", "Check:0:Scan from scn-c written: C-1"}))
             ' Nothing answers at the scanner's web service.
             Dim lines = run.Scan(scanner, "B-1", "Transmission")
             Assert.That(lines.Take(2), [Is].EqualTo({"ID:1;scan:B-1", "Transmitting to server... (via webservice)"}))
