@@ -100,17 +100,20 @@ Public Class ServiceTests
             Dim all As New FormLog(Nothing)
             ' Through the stand-in ServiceControllers (the test's name for the type is ambiguous), one
             ' after the other: two processes writing Mono's local event log at once can overwrite an entry.
+            Dim startLogged = Sub(service)
+                                  Dim before = all.ListView1.Items.Count
+                                  service.Start()
+                                  Dialogs.WaitFor(Function()
+                                                      Try
+                                                          all.LoadLog()
+                                                      Catch ex As NullReferenceException ' an entry still being written
+                                                          Return False
+                                                      End Try
+                                                      Return all.ListView1.Items.Count > before AndAlso service.Status = ServiceControllerStatus.Stopped
+                                                  End Function)
+                              End Sub
             For Each service In Service1.GetAllServices()
-                Dim before = all.ListView1.Items.Count
-                service.Start()
-                Dialogs.WaitFor(Function()
-                                    Try
-                                        all.LoadLog()
-                                    Catch ex As NullReferenceException ' an entry still being written
-                                        Return False
-                                    End Try
-                                    Return all.ListView1.Items.Count > before AndAlso service.Status = ServiceControllerStatus.Stopped
-                                End Function)
+                startLogged(service)
             Next
             frm.ButtonRefresh.PerformClick()
             Assert.That(Rows(frm), [Is].EquivalentTo({"North=Stopped", "South=Stopped"}))
@@ -125,7 +128,16 @@ Public Class ServiceTests
             End Using
             Assert.That(complete, [Is].EquivalentTo(names.Select(Function(n) n & ":" & started)))
             Assert.That(specific, [Is].EqualTo({started}))
+
+            ' A wrong key gets as far as the refusal, and the service ends itself: it can be started again.
+            Registry.LocalMachine.CreateSubKey(Base).SetValue("licencekey", "0123456789")
+            Registry.LocalMachine.CreateSubKey(Base).Flush()
+            Dim north = Service1.GetAllServices().First(Function(s) s.ServiceName = names(0))
+            startLogged(north)
+            startLogged(north)
+            Assert.That(all.ListView1.Items.Cast(Of ListViewItem).Count(Function(i) i.Text = names(0) & ":Service not licenced. Service stopped"), [Is].EqualTo(2))
         Finally
+            Registry.LocalMachine.CreateSubKey(Base).DeleteValue("licencekey", False)
             frm.Close()
             Array.ForEach(names, AddressOf WindowTests.DeleteService)
         End Try

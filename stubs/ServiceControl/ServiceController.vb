@@ -75,7 +75,11 @@ Namespace Global.System.ServiceProcess
             Dim host As New ProcessStartInfo("mono-service", "-l:""" & LockFile & """ """ & File.ReadAllText(entry).Trim() & """ """ & _name & """")
             host.UseShellExecute = False
             host.EnvironmentVariables.Remove("DISPLAY")
-            Process.Start(host).WaitForExit()
+            ' A service that ended itself (End) leaves its lock file, whose process runs no longer.
+            File.Delete(LockFile)
+            Dim p As Process = Process.Start(host)
+            p.WaitForExit()
+            If p.ExitCode <> 0 Then Throw New InvalidOperationException("Service " & _name & " could not be started.")
         End Sub
 
         ' SIGTERM makes mono-service call OnStop and end.
