@@ -5,7 +5,10 @@ Public Class FormAddSapAccess
     ''' Starts as a new SapConfig, so Save can fill it even when SAPLogon was never read.
     ''' </summary>
     Dim returnConf As New Sap.SapConfig
-    Dim cancel As Boolean = False
+    ''' <summary>
+    ''' Starts True, so only Save counts as confirming.
+    ''' </summary>
+    Dim cancel As Boolean = True
 
     ''' <summary>
     ''' Pre-fills the boxes from pSapConfig when one is given, blocks until the form closes, then
@@ -22,8 +25,7 @@ Public Class FormAddSapAccess
 
         End If
         MyBase.ShowDialog()
-        ' Only the Cancel button sets this, so closing the window any other way returns
-        ' returnConf.
+        ' Only Save clears this, so closing the window any other way returns Nothing.
         If cancel Then
             Return Nothing
         End If
@@ -42,7 +44,8 @@ Public Class FormAddSapAccess
         sapConfig = sapCon.Connect()
         ' Replaces returnConf; Save then writes the box values into this object.
         returnConf = sapConfig
-        If Not IsNothing(sapConfig) Then
+        ' A failed logon returns an empty SapConfig (a structure is never Nothing): the boxes stay.
+        If Not Sap.SapConfig.IsEmpty(sapConfig) Then
             Me.TextBoxApplicationServer.Text = sapConfig.ApplicationServer
             Me.TextBoxClient.Text = sapConfig.Client
             Me.TextBoxLanguage.Text = sapConfig.Language

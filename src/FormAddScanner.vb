@@ -3,7 +3,11 @@ Imports Cognex.DataMan.SDK.Discovery
 Imports System.Net
 
 Public Class FormAddScanner
-    Private isCanceled As Boolean = False
+    ''' <summary>
+    ''' Starts True, so only the Add button counts as confirming; closing the window any other way
+    ''' cancels.
+    ''' </summary>
+    Private isCanceled As Boolean = True
     Dim _syncContext As WindowsFormsSynchronizationContext = Nothing
     Dim returnScannerName As String = String.Empty
 

@@ -69,7 +69,8 @@ Public Class FormAddService
         If (canceled = False) Then
             If (internalScanners.Count > 0 And String.IsNullOrWhiteSpace(TextBoxServiceAlias.Text) = False) Then
                 Dim internalServiceName As String
-                If (IsNothing(givenServiceInformation) = False) Then
+                ' A given service without a ServiceName takes the fresh name that the load gave it.
+                If (IsNothing(givenServiceInformation) = False AndAlso IsNothing(givenServiceInformation.ServiceName) = False) Then
                     internalServiceName = givenServiceInformation.ServiceName
                 Else
                     internalServiceName = preName

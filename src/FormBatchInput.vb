@@ -151,6 +151,8 @@ Public Class FormBatchInput
 
     Private Sub btnSetValue_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetValue.Click
         Dim currentRow As Integer = gridBDCdata.CurrentRowIndex
+        ' Without data there is no row to change.
+        If currentRow < 0 Then Return
         Dim sel1 As New frmSelectConversion()
         sel1.ShowDialog()
         If sel1.contype <> "-" Then
@@ -158,10 +160,13 @@ Public Class FormBatchInput
             ' conversion was chosen.
             gridBDCdata.Item(currentRow, 4) = sel1.contype + sel1.regextxt
         End If
+        sel1.Dispose()
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim currentRow As Integer = gridBDCdata.CurrentRowIndex
+        ' Without data there is no row to simulate.
+        If currentRow < 0 Then Return
         ' The conversion is simulated on the sample value.
         MsgBox("Conversion result: " + ClassRFC.interpret(CStr(gridBDCdata.Item(currentRow, 4)), txtValue.Text))
     End Sub

@@ -7,6 +7,7 @@ Public Class FormBatchInputList
     Private Sub LoadBatchInputs()
         Me.ListBoxBatchInput.Items.Clear()
         Me.ListBoxBatchInputAssociation.Items.Clear()
+        batchInputs.Clear()
 
         ' Load XML 
         Dim basePath As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "TELMEDOR", "ScanGW")

@@ -55,17 +55,20 @@ Public Class FormLog
                 If IsNothing(_information) Then
                     ListView1.Items.Add(destLog.Entries(i).Message).SubItems.Add(destLog.Entries(i).TimeWritten.ToString("dd.MM.yyyy HH:mm:ss"))
                 Else
-                    ' Prefix match ignores case; after the name is removed, Substring(1) drops the
+                    ' Prefix match ignores case; after the name prefix is cut, Substring(1) drops the
                     ' one character that followed it, e.g. "Svc1:started" becomes "started".
                     If destLog.Entries(i).Message.ToUpper.StartsWith(_information.ServiceName.ToUpper) Then
                         Dim sTemp As String = destLog.Entries(i).Message
-                        sTemp = sTemp.Replace(_information.ServiceName, "")
+                        sTemp = sTemp.Substring(_information.ServiceName.Length)
                         sTemp = sTemp.Substring(1)
                         ListView1.Items.Add(sTemp).SubItems.Add(destLog.Entries(i).TimeWritten.ToString("dd.MM.yyyy HH:mm:ss"))
                     End If
                 End If
             Next
         End If
+        For Each elog In elogs
+            elog.Dispose()
+        Next
 
     End Sub
 

@@ -231,8 +231,7 @@ Public Class Sap
         pSapConfig.SysId = _sapconnection.SystemID
         pSapConfig.SysNum = _sapconnection.SystemNumber
         pSapConfig.Suser = _sapconnection.User
-        pSapConfig.SaveToFile(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "TELMEDOR", "ScanGW", "sap_" & pSapConfig.ApplicationServer & "_" & pSapConfig.Suser & "_" & Now.ToString("yyyyMMddHHmmss") & ".sapc"))
-        Return True
+        Return pSapConfig.SaveToFile(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "TELMEDOR", "ScanGW", "sap_" & pSapConfig.ApplicationServer & "_" & pSapConfig.Suser & "_" & Now.ToString("yyyyMMddHHmmss") & ".sapc"))
     End Function
 
     ''' <summary>

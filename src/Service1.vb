@@ -116,7 +116,11 @@ Public Class Service1
                         ' The "runas" verb makes Windows ask for elevation. The current,
                         ' unelevated process then ends either way.
                         elevatedProcess.StartInfo.Verb = "runas"
-                        elevatedProcess.Start()
+                        Try
+                            elevatedProcess.Start()
+                        Catch ex As Win32Exception
+                            ' The elevation prompt was declined: the program ends unrestarted.
+                        End Try
                         End  ' remember End!!!!!
                     Else
                         End ' remember End!!!!!
@@ -378,12 +382,19 @@ Public Class Service1
                     _connector.RemoveAt(i)
                 Next
                 For i = _system.Count - 1 To 0 Step -1
+                    If _system(i).State = ConnectionState.Connected Then _system(i).Disconnect()
+                    _system(i).Dispose()
                     _system(i) = Nothing
                     _system.RemoveAt(i)
                 Next
                 For i = _scannerNames.Count - 1 To 0 Step -1
                     _scannerNames(i) = Nothing
                     _scannerNames.RemoveAt(i)
+                Next
+                ' The collectors go too, so that a collector's index keeps matching its scanner's name.
+                For i = _results.Count - 1 To 0 Step -1
+                    RemoveHandler _results(i).ComplexResultArrived, AddressOf _results_ComplexResultArrived
+                    _results.RemoveAt(i)
                 Next
             End If
         ElseIf pId > -1 Then
@@ -396,6 +407,8 @@ Public Class Service1
             End If
             If Not IsNothing(_system) Then
                 If pId < _system.Count Then
+                    If _system(pId).State = ConnectionState.Connected Then _system(pId).Disconnect()
+                    _system(pId).Dispose()
                     _system(pId) = Nothing
                     _system.RemoveAt(pId)
                 End If
@@ -406,6 +419,10 @@ Public Class Service1
                     _scannerNames(pId) = Nothing
                     _scannerNames.RemoveAt(pId)
                 End If
+            End If
+            If pId < _results.Count Then
+                RemoveHandler _results(pId).ComplexResultArrived, AddressOf _results_ComplexResultArrived
+                _results.RemoveAt(pId)
             End If
         End If
     End Sub
@@ -527,6 +544,13 @@ Public Class Service1
         Log("(ser):Trying to connect...")
         connected = True
         Try
+            ' Discovery can report the same scanner more than once: its port is open already.
+            If Me._scannerNames.Exists(Function(n) n.ToUpper = pSystemInfo.ToString.ToUpper) Then
+                Log("(ser):Already connected to " & pSystemInfo.ToString)
+                connected = False
+                Return
+            End If
+
             Dim systemInfo As SerSystemDiscoverer.SystemInfo = pSystemInfo
 
             Dim _connector As SerSystemConnector = New SerSystemConnector(systemInfo.PortName, systemInfo.Baudrate)
@@ -577,7 +601,7 @@ Public Class Service1
         If (Not String.IsNullOrEmpty(e.ReadString)) Then
             scanText = CType(e.ReadString, String)
         Else
-            scanText = GetReadStringFromResultXml(e.XmlResult)
+            scanText = GetReadStringFromResultXml(e.XmlResult, idx)
         End If
 
         Dim servicedef As New Scanner
@@ -684,7 +708,7 @@ Public Class Service1
     ''' <param name="resultXml"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Private Function GetReadStringFromResultXml(ByVal resultXml As String) As String
+    Private Function GetReadStringFromResultXml(ByVal resultXml As String, ByVal pIndex As Integer) As String
         Try
             Dim doc As New XmlDocument()
             doc.LoadXml(resultXml)
@@ -698,10 +722,10 @@ Public Class Service1
                     ' returns the raw node text.
                     If attribute.InnerText = "base64" Then
                         Dim data() As Byte = Convert.FromBase64String(node.InnerText)
-                        ' The decoded bytes are turned into text with the encoding of the first
-                        ' connected system, whichever scanner sent the result. With no system in
-                        ' the list this throws, and the method returns "".
-                        Return _system(0).Encoding.GetString(data, 0, data.Length)
+                        ' The decoded bytes are turned into text with the encoding of the system
+                        ' that sent the result. Without it in the list this throws, and the method
+                        ' returns "".
+                        Return _system(pIndex).Encoding.GetString(data, 0, data.Length)
                     End If
                 End If
 

@@ -140,6 +140,7 @@ Public Class ServiceInformation
             ' Start does not wait for sc.exe, so the registry is written whether or not the
             ' service was created.
             pProcess.Start()
+            pProcess.Dispose()
         End If
 
         ' Opens the key or creates it. Writing under HKLM needs administrator rights.

@@ -70,6 +70,8 @@ Public Class ClassRFC
         lpI_UPDATE = msapRFC.Exports("I_UPDATE")
 
         lpT_BDCDATA = msapRFC.Tables("T_BDCDATA")
+        ' Rows of an earlier call on this function would stay before the new ones.
+        lpT_BDCDATA.refresh()
         lpT_BDCMESSAGES = msapRFC.Tables("T_BDCMESSAGES")
         lpT_BDCMESSAGES.refresh()
 

@@ -110,7 +110,11 @@ Public Class FormConfiguration
                 ListView1.Items.Add(ServiceInfo2.ServiceAlias).SubItems.Add(strStatus)
                 servicesInformation.Add(ServiceInfo2)
                 Serviceanzahl = Serviceanzahl + 1
+                sc.Dispose()
             End If
+        Next
+        For Each service In services
+            service.Dispose()
         Next
 
         ' With rows present, the SelectedIndexChanged handler refills the scanner list, so it only
@@ -192,10 +196,12 @@ Public Class FormConfiguration
                         ' the registry delete below may run before sc.exe finishes.
                         p.StartInfo.Verb = "runas"
                         p.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
-                        p.Start()
 
 
                         Try
+                            ' A declined elevation prompt throws here and leaves the registry as it is.
+                            p.Start()
+                            p.Dispose()
                             Dim regVariablen As Microsoft.Win32.RegistryKey
                             ' Failure to open the key or to delete the subtree, for example a
                             ' missing subkey or lacking rights, is ignored.

@@ -1,9 +1,9 @@
 ''' <summary>
 ''' Each button stores a conversion in contype and regextxt and then closes the dialog. "-" marks
-''' Cancel; closing by the title bar leaves both fields Nothing.
+''' Cancel, and a dialog closed by its title bar, which leaves regextxt Nothing.
 ''' </summary>
 Public Class frmSelectConversion
-    Public contype As String
+    Public contype As String = "-"
     Public regextxt As String
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCopy.Click
@@ -21,8 +21,8 @@ Public Class frmSelectConversion
     Private Sub btnRegExN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRegExN.Click
         Dim num As Integer
         ' The box counts matches from 1, but the stored index counts from 0, so "3" gives
-        ' "%REGEX:2%". Non-numeric text throws on this implicit conversion.
-        num = txtRegExN.Text - 1
+        ' "%REGEX:2%". Non-numeric text counts as 0.
+        num = Val(txtRegExN.Text) - 1
         ' Zero or negative entries fall back to the first match.
         If num < 0 Then
             MsgBox("First Match number = 1")

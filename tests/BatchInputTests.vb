@@ -52,7 +52,13 @@ Public Class BatchInputTests
     Public Sub ImportShowsTheRecordingInTheGrid()
         Dim rec = WriteRecording(Recording)
         Dim trx As String = Nothing, shown As String() = Nothing
-        Using d As New Dialogs(Dialogs.Click("Import BDC data"), Dialogs.OpenFile(rec),
+        ' Before the import there is no row: replacing and simulating do nothing.
+        Dim empty As Action(Of Form) = Sub(f)
+                                           CType(f, FormBatchInput).btnSetValue.PerformClick()
+                                           CType(f, FormBatchInput).Button2.PerformClick()
+                                           Dialogs.Click("Import BDC data")(f)
+                                       End Sub
+        Using d As New Dialogs(empty, Dialogs.OpenFile(rec),
                                Editor(Sub(frm)
                                           trx = frm.txtTrx.Text
                                           shown = Rows(frm)
@@ -107,10 +113,10 @@ Public Class BatchInputTests
         Assert.That(BDC_CollectionSerialized.LoadXML(bdcPath).AllInstructions(1).FVAL, [Is].EqualTo("%REGEX:1%\d+"))
     End Sub
 
-    ''' <summary>A match number below 1 falls back to the first match after a message; Cancel keeps the value.</summary>
+    ''' <summary>A match number below 1 or not a number falls back to the first match after a message; Cancel or closing keeps the value.</summary>
     <Test>
-    Public Sub MatchNumberBelowOneAndCancel()
-        Dim replaced As String = Nothing, cancelled As String = Nothing
+    Public Sub MatchNumberBelowOneOrNotANumberAndCancelOrClose()
+        Dim replaced As String = Nothing, cancelled As String = Nothing, notNumber As String = Nothing, closed As String = Nothing
         Using d As New Dialogs(Editor(Sub(frm)
                                           frm.gridBDCdata.CurrentRowIndex = 1
                                           frm.btnSetValue.PerformClick()
@@ -128,6 +134,22 @@ Public Class BatchInputTests
                                Dialogs.Click("Cancel"),
                                Editor(Sub(frm)
                                           cancelled = CStr(frm.gridBDCdata(1, 4))
+                                          frm.btnSetValue.PerformClick()
+                                      End Sub),
+                               Sub(f)
+                                   Dim sel = CType(f, frmSelectConversion)
+                                   sel.txtRegExN.Text = "x"
+                                   sel.txtRegEx.Text = "\d"
+                                   sel.btnRegExN.PerformClick()
+                               End Sub,
+                               Dialogs.Click("OK"),
+                               Editor(Sub(frm)
+                                          notNumber = CStr(frm.gridBDCdata(1, 4))
+                                          frm.btnSetValue.PerformClick()
+                                      End Sub),
+                               Sub(f) f.Close(),
+                               Editor(Sub(frm)
+                                          closed = CStr(frm.gridBDCdata(1, 4))
                                           frm.btnClose.PerformClick()
                                       End Sub))
             Call New FormBatchInput().ShowDialog(New Scanner With {.ScannerId = "scn2", .BatchInputConfigPath = SavedFile()})
@@ -136,6 +158,8 @@ Public Class BatchInputTests
         End Using
         Assert.That(replaced, [Is].EqualTo("%REGEX:0%[0-9]{1,10}"))
         Assert.That(cancelled, [Is].EqualTo(replaced))
+        Assert.That(notNumber, [Is].EqualTo("%REGEX:0%\d"))
+        Assert.That(closed, [Is].EqualTo(notNumber))
     End Sub
 
     <Test>

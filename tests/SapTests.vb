@@ -48,7 +48,18 @@ Public Class SapTests
                                            listed = CType(f, FormSapAccess).ListBoxSapAccess.Items.Cast(Of String).ToArray()
                                            Dialogs.Click("Close")(f)
                                        End Sub
-        Dim steps = {Dialogs.Click("Add"), Dialogs.Click("Gather Information from SAPLogon")}.Concat(Logon).Concat({save, Dialogs.Click("Add"), Dialogs.Click("Cancel"), close})
+        ' A logon left empty fails and keeps what was typed in the boxes.
+        Dim kept As String = Nothing
+        Dim typed As Action(Of Form) = Sub(f)
+                                           CType(f, FormAddSapAccess).TextBoxApplicationServer.Text = "sap-host"
+                                           Dialogs.Click("Gather Information from SAPLogon")(f)
+                                       End Sub
+        Dim cancel As Action(Of Form) = Sub(f)
+                                            kept = CType(f, FormAddSapAccess).TextBoxApplicationServer.Text
+                                            Dialogs.Click("Cancel")(f)
+                                        End Sub
+        Dim gather = {Dialogs.Click("Add"), Dialogs.Click("Gather Information from SAPLogon")}.Concat(Logon)
+        Dim steps = gather.Concat({save}).Concat(gather).Concat({Sub(f) f.Close(), Dialogs.Click("Add"), typed}).Concat(Logon.Select(Function(s) Dialogs.Type(""))).Concat({cancel, close})
         Using d As New Dialogs(steps.ToArray())
             Call New FormSapAccess().ShowDialog()
             Assert.That(d.Done)
@@ -57,7 +68,8 @@ Public Class SapTests
         Try
             Assert.That(boxes, [Is].EqualTo({"ANNA", "", "100", "00", "127.0.0.1", "DE"}), "the password is typed by hand")
             Assert.That(listed, [Is].EqualTo({"P01 - ANNA"}))
-            Assert.That(files.Length, [Is].EqualTo(1), "a cancelled profile is not saved")
+            Assert.That(kept, [Is].EqualTo("sap-host"))
+            Assert.That(files.Length, [Is].EqualTo(1), "a profile closed or cancelled is not saved")
             Assert.That(Sap.SapConfig.LoadFromFile(files(0)), [Is].EqualTo(New Sap.SapConfig With {.Suser = "ANNA", .SapPassword = "secret", .Client = "100", .SysNum = "00",
                 .ApplicationServer = "127.0.0.1", .Language = "DE", .Sys = "PRD", .SysId = "P01", .Location = files(0)}))
         Finally
@@ -125,6 +137,14 @@ Public Class SapTests
             Assert.That(New ClassRFC().Add("CALL_TRANSACTION_FROM_TABLE"), [Is].False)
             Assert.That(d.Seen, [Is].EqualTo({"clsRFCNotConnected"}))
         End Using
+        ' A second call on the same function sends its own rows only.
+        Module1.server.Connect(New Sap.SapConfig With {.Suser = "ANNA", .SapPassword = "pw", .ApplicationServer = "127.0.0.1"})
+        Dim rfc As New ClassRFC
+        Assert.That(rfc.Add("CALL_TRANSACTION_FROM_TABLE"), [Is].True)
+        rfc.SetParamsCALL_TRANSACTION_FROM_TABLE(BDC_CollectionSerialized.LoadXML(Recording()), "LOT-1/B1")
+        Dim screenOnly As New BDC_data With {.TCode = "ZSCAN"}
+        screenOnly.Add("SAPMZSCAN", "0100", "D", "", "")
+        Assert.That(rfc.SetParamsCALL_TRANSACTION_FROM_TABLE(screenOnly, "LOT-2"), [Is].EqualTo("Called  S SCREEN 001 SAPMZSCAN 0100 ZSCAN "))
 
         Dim file = Path.Combine(temp, "sub", "all.sapc")
         Dim i = 0

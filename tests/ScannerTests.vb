@@ -127,6 +127,14 @@ Public Class ScannerTests
                 Assert.That(chosen.ScannerId, [Is].EqualTo("Dock-7"))
                 Assert.That(d.Seen, [Is].EqualTo({"Add Scanner", "Scanner Dock-7 found!", "Add Scanner", "Cannot connect!", "Add Scanner"}))
             End Using
+            Using d As New Dialogs(Sub(f)
+                                       Dim frm = CType(f, FormAddScanner)
+                                       Dialogs.WaitFor(Function() frm.ButtonAdd.Visible)
+                                       frm.ComboBoxScannerId.SelectedIndex = 0
+                                       frm.Close()
+                                   End Sub)
+                Assert.That(New FormAddScanner().ShowDialog().ScannerId, [Is].Null, "a window closed after choosing adds no scanner")
+            End Using
         End Using
         Assert.That(found.Distinct(), [Is].EqualTo({"Dock-7"}))
         Assert.That(named(0), [Is].EqualTo("Dock-7"))
@@ -150,6 +158,14 @@ Public Class ScannerTests
             Next
             Assert.That(run.Scan(scanner, "4711-ABC", "Check:"), [Is].EqualTo({"ID:1;scan:4711-ABC", "Transmitting to server... (via webservice)",
                                                                                 "Transmission successful.", "Check:0:Scan from scn-a written: 4711-ABC"}))
+            ' A full cleanup, as at OnStop, disconnects and empties the lists together: a scanner connected again keeps its name.
+            run.Call("CleanupConnection", -1)
+            For Each list In {"_connector", "_system", "_scannerNames", "_results"}
+                Assert.That(run.Field(Of System.Collections.ICollection)(list).Count, [Is].EqualTo(0), list)
+            Next
+            run.Until(Sub() run.Call("ConnectManual", MRegistry.ManualScanners(0)), "(eth):Connect to")
+            Assert.That(run.Scan(scanner, "4712", "Check:", 1000), [Is].EqualTo({"ID:2;scan:4712", "Transmitting to server... (via webservice)",
+                                                                                "Transmission successful.", "Check:0:Scan from scn-a written: 4712"}))
         End Using
     End Sub
 
@@ -186,7 +202,7 @@ Public Class ScannerTests
     <Test>
     Public Sub ResultXmlIsReadPlainOrNotAtAll()
         Dim service As New Service1
-        Dim read As Func(Of String, Object) = Function(xml) ServiceRun.Invoke(service, "GetReadStringFromResultXml", xml)
+        Dim read As Func(Of String, Object) = Function(xml) ServiceRun.Invoke(service, "GetReadStringFromResultXml", xml, 0)
         Assert.That(read("<result><general><full_string>4711</full_string></general></result>"), [Is].EqualTo("4711"))
         Assert.That(read("<result><general><full_string encoding=""hex"">3437</full_string></general></result>"), [Is].EqualTo("3437"))
         Assert.That(read("<result><general/></result>"), [Is].EqualTo(""))

@@ -88,6 +88,10 @@ Namespace Global.System.ServiceProcess
             If p Is Nothing Then Throw New InvalidOperationException("Service " & _name & " is not running.")
             Process.Start("kill", p.Id.ToString()).WaitForExit()
         End Sub
+
+        ' Holds no handle of its own: nothing to release.
+        Public Sub Dispose()
+        End Sub
     End Class
 
 End Namespace
