@@ -138,8 +138,11 @@ Public Class ServiceInformation
             pProcess.StartInfo.Verb = "runas"
             pProcess.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
             ' Start does not wait for sc.exe, so the registry is written whether or not the
-            ' service was created.
-            pProcess.Start()
+            ' service was created, also when the elevation prompt is declined.
+            Try
+                pProcess.Start()
+            Catch ex As System.ComponentModel.Win32Exception
+            End Try
             pProcess.Dispose()
         End If
 
