@@ -28,7 +28,7 @@ Partial Class FormConfiguration
         Me.Button1 = New System.Windows.Forms.Button()
         Me.Button2 = New System.Windows.Forms.Button()
         Me.ButtonRefresh = New System.Windows.Forms.Button()
-        Me.ListView1 = New System.Windows.Forms.ListView()
+        Me.ListViewServices = New System.Windows.Forms.ListView()
         Me.ColumnServiceName = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.ColumnServiceStatus = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.ButtonRunService = New System.Windows.Forms.Button()
@@ -37,7 +37,7 @@ Partial Class FormConfiguration
         Me.ButtonLog = New System.Windows.Forms.Button()
         Me.GroupBoxServiceInformation = New System.Windows.Forms.GroupBox()
         Me.LabelScanner = New System.Windows.Forms.Label()
-        Me.ListBox1 = New System.Windows.Forms.ListBox()
+        Me.ListBoxScanner = New System.Windows.Forms.ListBox()
         Me.ButtonSpecificLog = New System.Windows.Forms.Button()
         Me.ButtonSapAccess = New System.Windows.Forms.Button()
         Me.Button4 = New System.Windows.Forms.Button()
@@ -87,22 +87,22 @@ Partial Class FormConfiguration
         Me.ButtonRefresh.Text = "Refresh"
         Me.ButtonRefresh.UseVisualStyleBackColor = True
         '
-        'ListView1
+        'ListViewServices
         '
-        Me.ListView1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.ListViewServices.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ListView1.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnServiceName, Me.ColumnServiceStatus})
-        Me.ListView1.FullRowSelect = True
-        Me.ListView1.GridLines = True
-        Me.ListView1.HideSelection = False
-        Me.ListView1.Location = New System.Drawing.Point(12, 25)
-        Me.ListView1.MultiSelect = False
-        Me.ListView1.Name = "ListView1"
-        Me.ListView1.Size = New System.Drawing.Size(184, 205)
-        Me.ListView1.TabIndex = 5
-        Me.ListView1.UseCompatibleStateImageBehavior = False
-        Me.ListView1.View = System.Windows.Forms.View.Details
+        Me.ListViewServices.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnServiceName, Me.ColumnServiceStatus})
+        Me.ListViewServices.FullRowSelect = True
+        Me.ListViewServices.GridLines = True
+        Me.ListViewServices.HideSelection = False
+        Me.ListViewServices.Location = New System.Drawing.Point(12, 25)
+        Me.ListViewServices.MultiSelect = False
+        Me.ListViewServices.Name = "ListViewServices"
+        Me.ListViewServices.Size = New System.Drawing.Size(184, 205)
+        Me.ListViewServices.TabIndex = 5
+        Me.ListViewServices.UseCompatibleStateImageBehavior = False
+        Me.ListViewServices.View = System.Windows.Forms.View.Details
         '
         'ColumnServiceName
         '
@@ -159,7 +159,7 @@ Partial Class FormConfiguration
         Me.GroupBoxServiceInformation.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.GroupBoxServiceInformation.Controls.Add(Me.LabelScanner)
-        Me.GroupBoxServiceInformation.Controls.Add(Me.ListBox1)
+        Me.GroupBoxServiceInformation.Controls.Add(Me.ListBoxScanner)
         Me.GroupBoxServiceInformation.Location = New System.Drawing.Point(202, 12)
         Me.GroupBoxServiceInformation.Name = "GroupBoxServiceInformation"
         Me.GroupBoxServiceInformation.Size = New System.Drawing.Size(152, 226)
@@ -176,16 +176,16 @@ Partial Class FormConfiguration
         Me.LabelScanner.TabIndex = 12
         Me.LabelScanner.Text = "Scanner:"
         '
-        'ListBox1
+        'ListBoxScanner
         '
-        Me.ListBox1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.ListBoxScanner.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ListBox1.FormattingEnabled = True
-        Me.ListBox1.Location = New System.Drawing.Point(6, 32)
-        Me.ListBox1.Name = "ListBox1"
-        Me.ListBox1.Size = New System.Drawing.Size(140, 186)
-        Me.ListBox1.TabIndex = 11
+        Me.ListBoxScanner.FormattingEnabled = True
+        Me.ListBoxScanner.Location = New System.Drawing.Point(6, 32)
+        Me.ListBoxScanner.Name = "ListBoxScanner"
+        Me.ListBoxScanner.Size = New System.Drawing.Size(140, 186)
+        Me.ListBoxScanner.TabIndex = 11
         '
         'ButtonSpecificLog
         '
@@ -266,7 +266,7 @@ Partial Class FormConfiguration
         Me.Controls.Add(Me.ButtonLog)
         Me.Controls.Add(Me.Button3)
         Me.Controls.Add(Me.ButtonStopService)
-        Me.Controls.Add(Me.ListView1)
+        Me.Controls.Add(Me.ListViewServices)
         Me.Controls.Add(Me.ButtonRefresh)
         Me.Controls.Add(Me.Button2)
         Me.Controls.Add(Me.Button1)
@@ -286,7 +286,7 @@ Partial Class FormConfiguration
     Friend WithEvents Button1 As System.Windows.Forms.Button
     Friend WithEvents Button2 As System.Windows.Forms.Button
     Friend WithEvents ButtonRefresh As System.Windows.Forms.Button
-    Friend WithEvents ListView1 As System.Windows.Forms.ListView
+    Friend WithEvents ListViewServices As System.Windows.Forms.ListView
     Friend WithEvents ColumnServiceName As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnServiceStatus As System.Windows.Forms.ColumnHeader
     Friend WithEvents ButtonRunService As System.Windows.Forms.Button
@@ -295,7 +295,7 @@ Partial Class FormConfiguration
     Friend WithEvents ButtonLog As System.Windows.Forms.Button
     Friend WithEvents GroupBoxServiceInformation As System.Windows.Forms.GroupBox
     Friend WithEvents ButtonSpecificLog As System.Windows.Forms.Button
-    Friend WithEvents ListBox1 As System.Windows.Forms.ListBox
+    Friend WithEvents ListBoxScanner As System.Windows.Forms.ListBox
     Friend WithEvents LabelScanner As System.Windows.Forms.Label
     Friend WithEvents ButtonSapAccess As System.Windows.Forms.Button
     Friend WithEvents Button4 As System.Windows.Forms.Button

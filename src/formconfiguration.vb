@@ -22,10 +22,10 @@ Public Class FormConfiguration
 
         Dim serviceInfo As ServiceInformation = Nothing
 
-        If Not IsNothing(ListView1.SelectedIndices) AndAlso ListView1.SelectedIndices.Count > 0 Then
+        If Not IsNothing(ListViewServices.SelectedIndices) AndAlso ListViewServices.SelectedIndices.Count > 0 Then
 
 
-            If ListView1.SelectedIndices(0) > -1 Then
+            If ListViewServices.SelectedIndices(0) > -1 Then
 
                 For i As Integer = 0 To servicesInformation.Count - 1
 
@@ -35,7 +35,7 @@ Public Class FormConfiguration
 
                             Try
 
-                                If ListView1.SelectedItems(0).Text.ToUpper = servicesInformation(i).ServiceAlias.ToUpper Then
+                                If ListViewServices.SelectedItems(0).Text.ToUpper = servicesInformation(i).ServiceAlias.ToUpper Then
                                     serviceInfo = servicesInformation(i)
 
                                 End If
@@ -67,11 +67,11 @@ Public Class FormConfiguration
 
         Dim SelectedIndex As Integer = -1
 
-        If ListView1.SelectedIndices.Count > 0 Then
-            SelectedIndex = ListView1.SelectedIndices(0)
+        If ListViewServices.SelectedIndices.Count > 0 Then
+            SelectedIndex = ListViewServices.SelectedIndices(0)
         End If
 
-        ListView1.Items.Clear()
+        ListViewServices.Items.Clear()
         servicesInformation.Clear()
 
 
@@ -107,7 +107,7 @@ Public Class FormConfiguration
                 End Select
                 ' The row text is the alias, which is what GetCurrentSelectedServiceInformation
                 ' matches against, so both must stay the same.
-                ListView1.Items.Add(ServiceInfo2.ServiceAlias).SubItems.Add(strStatus)
+                ListViewServices.Items.Add(ServiceInfo2.ServiceAlias).SubItems.Add(strStatus)
                 servicesInformation.Add(ServiceInfo2)
                 Serviceanzahl = Serviceanzahl + 1
                 sc.Dispose()
@@ -120,7 +120,7 @@ Public Class FormConfiguration
         ' With rows present, the SelectedIndexChanged handler refills the scanner list, so it only
         ' needs clearing here when there are no services.
         If servicesInformation.Count = 0 Then
-            ListBox1.Items.Clear()
+            ListBoxScanner.Items.Clear()
         End If
 
 
@@ -129,23 +129,23 @@ Public Class FormConfiguration
         ' the first row is selected.
         Dim index As Integer = servicesInformation.IndexOf(serviceInfo)
 
-        If ListView1.Items.Count > 0 Then
+        If ListViewServices.Items.Count > 0 Then
 
             If index < 0 Then
-                If SelectedIndex > -1 And SelectedIndex < ListView1.Items.Count Then
-                    ListView1.Items(SelectedIndex).Selected = True
+                If SelectedIndex > -1 And SelectedIndex < ListViewServices.Items.Count Then
+                    ListViewServices.Items(SelectedIndex).Selected = True
                 Else
-                    ListView1.Items(0).Selected = True
+                    ListViewServices.Items(0).Selected = True
                 End If
             Else
-                ListView1.Items(index).Selected = True
+                ListViewServices.Items(index).Selected = True
             End If
 
         End If
 
 
-        ListView1.Focus()
-        ListView1.Select()
+        ListViewServices.Focus()
+        ListViewServices.Select()
 
     End Sub
 
@@ -162,8 +162,8 @@ Public Class FormConfiguration
 
     Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click
 
-        If Not IsNothing(ListView1.SelectedIndices) AndAlso ListView1.SelectedIndices.Count > 0 Then
-            If ListView1.SelectedIndices(0) > -1 Then
+        If Not IsNothing(ListViewServices.SelectedIndices) AndAlso ListViewServices.SelectedIndices.Count > 0 Then
+            If ListViewServices.SelectedIndices(0) > -1 Then
 
                 Dim curServiceInformation As ServiceInformation = Nothing
 
@@ -171,11 +171,11 @@ Public Class FormConfiguration
 
                     ' An entry without an alias is matched by its ServiceName instead.
                     If IsNothing(servicesInformation(i).ServiceAlias) Then
-                        If ListView1.SelectedItems(0).Text.ToString.ToUpper = servicesInformation(i).ServiceName.ToUpper Then
+                        If ListViewServices.SelectedItems(0).Text.ToString.ToUpper = servicesInformation(i).ServiceName.ToUpper Then
                             curServiceInformation = servicesInformation(i)
                         End If
                     Else
-                        If ListView1.SelectedItems(0).Text.ToString.ToUpper = servicesInformation(i).ServiceAlias.ToUpper Then
+                        If ListViewServices.SelectedItems(0).Text.ToString.ToUpper = servicesInformation(i).ServiceAlias.ToUpper Then
                             curServiceInformation = servicesInformation(i)
                         End If
                     End If
@@ -223,7 +223,7 @@ Public Class FormConfiguration
 
     End Sub
 
-    Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles ButtonRefresh.Click
+    Private Sub ButtonRefresh_Click(sender As System.Object, e As System.EventArgs) Handles ButtonRefresh.Click
         LoadServices()
     End Sub
 
@@ -274,7 +274,7 @@ Public Class FormConfiguration
 
     End Sub
 
-    Private Sub Button3_Click_1(sender As System.Object, e As System.EventArgs) Handles Button3.Click
+    Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles Button3.Click
         Dim serviceInfo As ServiceInformation = GetCurrentSelectedServiceInformation()
 
         If Not IsNothing(serviceInfo) Then
@@ -305,7 +305,7 @@ Public Class FormConfiguration
 
     End Sub
 
-    Private Sub Button4_Click(sender As System.Object, e As System.EventArgs) Handles ButtonLog.Click
+    Private Sub ButtonLog_Click(sender As System.Object, e As System.EventArgs) Handles ButtonLog.Click
         ' Nothing is passed for the complete log, as opposed to one service's log.
         Dim frm As New FormLog(Nothing)
         frm.ShowDialog()
@@ -324,21 +324,21 @@ Public Class FormConfiguration
 
     End Sub
 
-    Private Sub ListView1_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ListView1.SelectedIndexChanged
+    Private Sub ListViewServices_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ListViewServices.SelectedIndexChanged
 
-        ListBox1.Items.Clear()
+        ListBoxScanner.Items.Clear()
 
         Dim serviceInfo As ServiceInformation = GetCurrentSelectedServiceInformation()
 
         If Not IsNothing(serviceInfo) Then
 
             For i As Integer = 0 To serviceInfo.ScannerIds.Count - 1
-                ListBox1.Items.Add(serviceInfo.ScannerIds(i).ScannerId)
+                ListBoxScanner.Items.Add(serviceInfo.ScannerIds(i).ScannerId)
             Next
 
             ' Preselects the first scanner when the service has any.
-            If ListBox1.SelectedIndex < 0 And serviceInfo.ScannerIds.Count > 0 Then
-                ListBox1.SelectedIndex = 0
+            If ListBoxScanner.SelectedIndex < 0 And serviceInfo.ScannerIds.Count > 0 Then
+                ListBoxScanner.SelectedIndex = 0
             End If
 
         End If
@@ -351,7 +351,7 @@ Public Class FormConfiguration
 
     End Sub
 
-    Private Sub Button4_Click_1(sender As System.Object, e As System.EventArgs) Handles Button4.Click
+    Private Sub Button4_Click(sender As System.Object, e As System.EventArgs) Handles Button4.Click
         Dim frm As New FormBatchInputList()
         frm.ShowDialog()
     End Sub

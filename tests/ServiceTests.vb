@@ -8,12 +8,12 @@ Public Class ServiceTests
 
     ''' <summary>The window's service list as "alias=status" rows.</summary>
     Private Shared Function Rows(frm As FormConfiguration) As String()
-        Return frm.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "=" & i.SubItems(1).Text).ToArray()
+        Return frm.ListViewServices.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "=" & i.SubItems(1).Text).ToArray()
     End Function
 
     ''' <summary>The scanners the window lists for the selected service (Mono's registry lowers key names).</summary>
     Private Shared Function Scanners(frm As FormConfiguration) As String()
-        Return frm.ListBox1.Items.Cast(Of String).Select(Function(s) s.ToUpper()).ToArray()
+        Return frm.ListBoxScanner.Items.Cast(Of String).Select(Function(s) s.ToUpper()).ToArray()
     End Function
 
     ''' <summary>A service SCANGW+alias with one manual scanner and log level All, as the editor saves it.</summary>
@@ -70,7 +70,7 @@ Public Class ServiceTests
                 frm.Button2.PerformClick()
             End Using
             Assert.That(Rows(frm), [Is].Empty)
-            Assert.That(frm.ListBox1.Items, [Is].Empty)
+            Assert.That(frm.ListBoxScanner.Items, [Is].Empty)
             Assert.That(Registry.LocalMachine.OpenSubKey(Base & name), [Is].Null)
             Assert.That(Service1.IsInstalled(), [Is].False)
         Finally
@@ -89,7 +89,7 @@ Public Class ServiceTests
         Dim frm As New FormConfiguration()
         frm.Show()
         Try
-            frm.ListView1.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "North").Selected = True
+            frm.ListViewServices.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "North").Selected = True
             Using d As New Dialogs(Dialogs.Click("OK"), Dialogs.Click("OK"))
                 frm.ButtonRunService.PerformClick()
                 Assert.That(d.Seen.LastOrDefault(), [Is].EqualTo("Not licensed: " & names(0)))
@@ -122,7 +122,7 @@ Public Class ServiceTests
             Using d As New Dialogs(ReadLog(complete))
                 frm.ButtonLog.PerformClick()
             End Using
-            frm.ListView1.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "South").Selected = True
+            frm.ListViewServices.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "South").Selected = True
             Using d As New Dialogs(ReadLog(specific))
                 frm.ButtonSpecificLog.PerformClick()
             End Using
