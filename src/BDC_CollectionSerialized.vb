@@ -25,4 +25,3 @@ Public Class BDC_CollectionSerialized
 
 End Class
 
-Public Delegate Sub mdelegate()

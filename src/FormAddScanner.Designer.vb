@@ -31,14 +31,14 @@ Partial Class FormAddScanner
         Me.Label1 = New System.Windows.Forms.Label()
         Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
-        Me.TextBox2 = New System.Windows.Forms.TextBox()
+        Me.TextBoxPort = New System.Windows.Forms.TextBox()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.Button1 = New System.Windows.Forms.Button()
-        Me.TextBox1 = New System.Windows.Forms.TextBox()
+        Me.TextBoxIpAddress = New System.Windows.Forms.TextBox()
         Me.Label3 = New System.Windows.Forms.Label()
-        Me.CheckBox1 = New System.Windows.Forms.CheckBox()
+        Me.CheckBoxManual = New System.Windows.Forms.CheckBox()
         Me.Label4 = New System.Windows.Forms.Label()
-        Me.TextBox3 = New System.Windows.Forms.TextBox()
+        Me.TextBoxScannerName = New System.Windows.Forms.TextBox()
         Me.GroupBox1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -91,12 +91,12 @@ Partial Class FormAddScanner
         '
         'GroupBox1
         '
-        Me.GroupBox1.Controls.Add(Me.TextBox3)
+        Me.GroupBox1.Controls.Add(Me.TextBoxScannerName)
         Me.GroupBox1.Controls.Add(Me.Label4)
-        Me.GroupBox1.Controls.Add(Me.TextBox2)
+        Me.GroupBox1.Controls.Add(Me.TextBoxPort)
         Me.GroupBox1.Controls.Add(Me.Label2)
         Me.GroupBox1.Controls.Add(Me.Button1)
-        Me.GroupBox1.Controls.Add(Me.TextBox1)
+        Me.GroupBox1.Controls.Add(Me.TextBoxIpAddress)
         Me.GroupBox1.Controls.Add(Me.Label3)
         Me.GroupBox1.Enabled = False
         Me.GroupBox1.Location = New System.Drawing.Point(12, 57)
@@ -106,12 +106,12 @@ Partial Class FormAddScanner
         Me.GroupBox1.TabStop = False
         Me.GroupBox1.Text = "Manual via IP"
         '
-        'TextBox2
+        'TextBoxPort
         '
-        Me.TextBox2.Location = New System.Drawing.Point(41, 46)
-        Me.TextBox2.Name = "TextBox2"
-        Me.TextBox2.Size = New System.Drawing.Size(82, 20)
-        Me.TextBox2.TabIndex = 6
+        Me.TextBoxPort.Location = New System.Drawing.Point(41, 46)
+        Me.TextBoxPort.Name = "TextBoxPort"
+        Me.TextBoxPort.Size = New System.Drawing.Size(82, 20)
+        Me.TextBoxPort.TabIndex = 6
         '
         'Label2
         '
@@ -131,12 +131,12 @@ Partial Class FormAddScanner
         Me.Button1.Text = "Test"
         Me.Button1.UseVisualStyleBackColor = True
         '
-        'TextBox1
+        'TextBoxIpAddress
         '
-        Me.TextBox1.Location = New System.Drawing.Point(41, 20)
-        Me.TextBox1.Name = "TextBox1"
-        Me.TextBox1.Size = New System.Drawing.Size(82, 20)
-        Me.TextBox1.TabIndex = 3
+        Me.TextBoxIpAddress.Location = New System.Drawing.Point(41, 20)
+        Me.TextBoxIpAddress.Name = "TextBoxIpAddress"
+        Me.TextBoxIpAddress.Size = New System.Drawing.Size(82, 20)
+        Me.TextBoxIpAddress.TabIndex = 3
         '
         'Label3
         '
@@ -147,15 +147,15 @@ Partial Class FormAddScanner
         Me.Label3.TabIndex = 2
         Me.Label3.Text = "IP:"
         '
-        'CheckBox1
+        'CheckBoxManual
         '
-        Me.CheckBox1.AutoSize = True
-        Me.CheckBox1.Location = New System.Drawing.Point(12, 39)
-        Me.CheckBox1.Name = "CheckBox1"
-        Me.CheckBox1.Size = New System.Drawing.Size(83, 17)
-        Me.CheckBox1.TabIndex = 11
-        Me.CheckBox1.Text = "Add Manual"
-        Me.CheckBox1.UseVisualStyleBackColor = True
+        Me.CheckBoxManual.AutoSize = True
+        Me.CheckBoxManual.Location = New System.Drawing.Point(12, 39)
+        Me.CheckBoxManual.Name = "CheckBoxManual"
+        Me.CheckBoxManual.Size = New System.Drawing.Size(83, 17)
+        Me.CheckBoxManual.TabIndex = 11
+        Me.CheckBoxManual.Text = "Add Manual"
+        Me.CheckBoxManual.UseVisualStyleBackColor = True
         '
         'Label4
         '
@@ -166,12 +166,12 @@ Partial Class FormAddScanner
         Me.Label4.TabIndex = 7
         Me.Label4.Text = "Name:"
         '
-        'TextBox3
+        'TextBoxScannerName
         '
-        Me.TextBox3.Location = New System.Drawing.Point(41, 72)
-        Me.TextBox3.Name = "TextBox3"
-        Me.TextBox3.Size = New System.Drawing.Size(82, 20)
-        Me.TextBox3.TabIndex = 8
+        Me.TextBoxScannerName.Location = New System.Drawing.Point(41, 72)
+        Me.TextBoxScannerName.Name = "TextBoxScannerName"
+        Me.TextBoxScannerName.Size = New System.Drawing.Size(82, 20)
+        Me.TextBoxScannerName.TabIndex = 8
         '
         'FormAddScanner
         '
@@ -179,7 +179,7 @@ Partial Class FormAddScanner
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(232, 209)
         Me.Controls.Add(Me.Label1)
-        Me.Controls.Add(Me.CheckBox1)
+        Me.Controls.Add(Me.CheckBoxManual)
         Me.Controls.Add(Me.GroupBox1)
         Me.Controls.Add(Me.ComboBoxScannerId)
         Me.Controls.Add(Me.ButtonCancel)
@@ -205,11 +205,11 @@ Partial Class FormAddScanner
     Friend WithEvents Timer1 As System.Windows.Forms.Timer
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents Button1 As System.Windows.Forms.Button
-    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBoxIpAddress As System.Windows.Forms.TextBox
     Friend WithEvents Label3 As System.Windows.Forms.Label
-    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
-    Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents CheckBoxManual As System.Windows.Forms.CheckBox
+    Friend WithEvents TextBoxPort As System.Windows.Forms.TextBox
     Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents TextBox3 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBoxScannerName As System.Windows.Forms.TextBox
     Friend WithEvents Label4 As System.Windows.Forms.Label
 End Class

@@ -19,14 +19,14 @@ Public Class FormAddScanner
     Public Overloads Function ShowDialog() As Scanner
         MyBase.ShowDialog()
         If (Not isCanceled) Then
-            If (Not CheckBox1.Checked AndAlso String.IsNullOrWhiteSpace(ComboBoxScannerId.Text)) Then
+            If (Not CheckBoxManual.Checked AndAlso String.IsNullOrWhiteSpace(ComboBoxScannerId.Text)) Then
                 MsgBox("The ScannerId-Value is empty. Please try again.")
             Else
                 Dim newScanner As New Scanner
-                If (CheckBox1.Checked) Then
+                If (CheckBoxManual.Checked) Then
                     newScanner.ScannerId = returnScannerName
-                    newScanner.IpAddress = TextBox1.Text
-                    newScanner.Port = TextBox2.Text
+                    newScanner.IpAddress = TextBoxIpAddress.Text
+                    newScanner.Port = TextBoxPort.Text
                 Else
                     newScanner.ScannerId = ComboBoxScannerId.Text
                 End If
@@ -47,7 +47,7 @@ Public Class FormAddScanner
         ButtonAdd.Visible = False
         ButtonCancel.Visible = False
         LabelScannerId.Visible = False
-        CheckBox1.Visible = False
+        CheckBoxManual.Visible = False
         GroupBox1.Visible = False
 
         _ethSystemDiscoverer = New EthSystemDiscoverer()
@@ -74,25 +74,25 @@ Public Class FormAddScanner
 
 
     ''' <summary>
-    ''' Handles the Add button. In list mode nothing is checked here; the empty ScannerId check runs
-    ''' in ShowDialog after the form closes.
+    ''' In list mode nothing is checked here; the empty ScannerId check runs in ShowDialog after
+    ''' the form closes.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAdd.Click
-        If (CheckBox1.Checked) Then
+    Private Sub ButtonAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAdd.Click
+        If (CheckBoxManual.Checked) Then
             Dim ret As String = String.Empty
             ' Silent, so an invalid IP shows no message box and is handled like a failed
             ' connection. An invalid port falls back to the default port.
-            If (Not TestIpEndPoint(TextBox1.Text, TextBox2.Text, ret, True)) Then
-                If (String.IsNullOrWhiteSpace(TextBox3.Text)) Then
+            If (Not TestIpEndPoint(TextBoxIpAddress.Text, TextBoxPort.Text, ret, True)) Then
+                If (String.IsNullOrWhiteSpace(TextBoxScannerName.Text)) Then
                     MessageBox.Show("Cannot connect to scanner to receive scanner name and none is manually provided. Please Enter the correct scanner name.")
-                    TextBox3.Focus()
+                    TextBoxScannerName.Focus()
                     Return
                 Else
                     Dim result As DialogResult = MessageBox.Show("Cannot connect to the scanner. Do you want to save anyway? Make sure to that the given scanner name is correct!", "Connection Error", MessageBoxButtons.YesNo)
                     Select Case (result)
                         Case DialogResult.Yes
                             'Manually named and forced - Save it
-                            returnScannerName = TextBox3.Text
+                            returnScannerName = TextBoxScannerName.Text
                             isCanceled = False
                             Me.Close()
                         Case DialogResult.No
@@ -103,7 +103,7 @@ Public Class FormAddScanner
                     Return
                 End If
             Else
-                If String.IsNullOrWhiteSpace(TextBox3.Text) Then
+                If String.IsNullOrWhiteSpace(TextBoxScannerName.Text) Then
                     Dim result As DialogResult = MessageBox.Show("No custom name is provided. Do you want to use the scanners default name '" & ret & "'?", "Custom Scanner Name", MessageBoxButtons.OKCancel)
                     Select Case (result)
                         Case DialogResult.OK
@@ -114,7 +114,7 @@ Public Class FormAddScanner
                     End Select
                 Else
                     'A custom name was given - save it
-                    returnScannerName = TextBox3.Text
+                    returnScannerName = TextBoxScannerName.Text
                 End If
             End If
         End If
@@ -122,7 +122,7 @@ Public Class FormAddScanner
         isCanceled = False
         Me.Close()
     End Sub
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonCancel.Click
+    Private Sub ButtonCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonCancel.Click
         isCanceled = True
         Me.Close()
     End Sub
@@ -134,13 +134,13 @@ Public Class FormAddScanner
         ButtonAdd.Visible = True
         ButtonCancel.Visible = True
         LabelScannerId.Visible = True
-        CheckBox1.Visible = True
+        CheckBoxManual.Visible = True
         GroupBox1.Visible = True
         Label1.Visible = False
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged
-        If CheckBox1.Checked Then
+    Private Sub CheckBoxManual_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxManual.CheckedChanged
+        If CheckBoxManual.Checked Then
             ComboBoxScannerId.Enabled = False
             GroupBox1.Enabled = True
         Else
@@ -149,12 +149,12 @@ Public Class FormAddScanner
         End If
     End Sub
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim sipAddress = TextBox1.Text
-        Dim sport = TextBox2.Text
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Dim sipAddress = TextBoxIpAddress.Text
+        Dim sport = TextBoxPort.Text
         Dim scannerName As String = String.Empty
         If (TestIpEndPoint(sipAddress, sport, scannerName)) Then
-            TextBox3.Text = scannerName
+            TextBoxScannerName.Text = scannerName
             MessageBox.Show("Scanner " & scannerName & " found!")
         Else
             MessageBox.Show("Cannot connect!")

@@ -34,7 +34,7 @@ Partial Class FormAddService
         Me.Button1 = New System.Windows.Forms.Button()
         Me.Button2 = New System.Windows.Forms.Button()
         Me.LabelSAPAccess = New System.Windows.Forms.Label()
-        Me.ComboBox1 = New System.Windows.Forms.ComboBox()
+        Me.ComboBoxSAPAccess = New System.Windows.Forms.ComboBox()
         Me.ButtonBatchInput = New System.Windows.Forms.Button()
         Me.TextBoxWebservice = New System.Windows.Forms.TextBox()
         Me.LabelWebService = New System.Windows.Forms.Label()
@@ -140,16 +140,16 @@ Partial Class FormAddService
         Me.LabelSAPAccess.TabIndex = 10
         Me.LabelSAPAccess.Text = "SAP Access:"
         '
-        'ComboBox1
+        'ComboBoxSAPAccess
         '
-        Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox1.Enabled = False
-        Me.ComboBox1.FormattingEnabled = True
-        Me.ComboBox1.Items.AddRange(New Object() {"Batch Input (RFC Call)", "Webservice"})
-        Me.ComboBox1.Location = New System.Drawing.Point(76, 86)
-        Me.ComboBox1.Name = "ComboBox1"
-        Me.ComboBox1.Size = New System.Drawing.Size(111, 21)
-        Me.ComboBox1.TabIndex = 11
+        Me.ComboBoxSAPAccess.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBoxSAPAccess.Enabled = False
+        Me.ComboBoxSAPAccess.FormattingEnabled = True
+        Me.ComboBoxSAPAccess.Items.AddRange(New Object() {"Batch Input (RFC Call)", "Webservice"})
+        Me.ComboBoxSAPAccess.Location = New System.Drawing.Point(76, 86)
+        Me.ComboBoxSAPAccess.Name = "ComboBoxSAPAccess"
+        Me.ComboBoxSAPAccess.Size = New System.Drawing.Size(111, 21)
+        Me.ComboBoxSAPAccess.TabIndex = 11
         '
         'ButtonBatchInput
         '
@@ -218,7 +218,7 @@ Partial Class FormAddService
         Me.Controls.Add(Me.TextBoxWebservice)
         Me.Controls.Add(Me.LabelWebService)
         Me.Controls.Add(Me.ButtonBatchInput)
-        Me.Controls.Add(Me.ComboBox1)
+        Me.Controls.Add(Me.ComboBoxSAPAccess)
         Me.Controls.Add(Me.LabelSAPAccess)
         Me.Controls.Add(Me.Button2)
         Me.Controls.Add(Me.Button1)
@@ -251,7 +251,7 @@ Partial Class FormAddService
     Friend WithEvents Button1 As System.Windows.Forms.Button
     Friend WithEvents Button2 As System.Windows.Forms.Button
     Friend WithEvents LabelSAPAccess As System.Windows.Forms.Label
-    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBoxSAPAccess As System.Windows.Forms.ComboBox
     Friend WithEvents ButtonBatchInput As System.Windows.Forms.Button
     Friend WithEvents TextBoxWebservice As System.Windows.Forms.TextBox
     Friend WithEvents LabelWebService As System.Windows.Forms.Label

@@ -75,9 +75,9 @@ Public Class FormAddService
                 Else
                     internalServiceName = preName
                 End If
-                ' ComboBox1.Text is the access shown for the scanner selected last. It is empty if
+                ' ComboBoxSAPAccess.Text is the access shown for the scanner selected last. It is empty if
                 ' nothing is selected.
-                Dim vServiceInformation As New ServiceInformation(internalServiceName, MRegistry.ConvertLogLevel(ComboBoxLogLevel.Text), internalScanners, TextBoxServiceAlias.Text, ServiceInformation.ConvertServiceAccess(ComboBox1.Text), response, kunde, MRegistry.KundeName)
+                Dim vServiceInformation As New ServiceInformation(internalServiceName, MRegistry.ConvertLogLevel(ComboBoxLogLevel.Text), internalScanners, TextBoxServiceAlias.Text, ServiceInformation.ConvertServiceAccess(ComboBoxSAPAccess.Text), response, kunde, MRegistry.KundeName)
                 Return vServiceInformation
             Else
                 Return Nothing
@@ -142,9 +142,9 @@ Public Class FormAddService
             TextBoxServiceAlias.Text = input
         End If
 
-        ' ComboBox1 is disabled in the designer until the service has at least one scanner.
+        ' ComboBoxSAPAccess is disabled in the designer until the service has at least one scanner.
         If (internalScanners.Count > 0) Then
-            Me.ComboBox1.Enabled = True
+            Me.ComboBoxSAPAccess.Enabled = True
         End If
 
         Me.Button1.Select()
@@ -157,7 +157,7 @@ Public Class FormAddService
             ' A scanner without an id is dropped, because all later lookups match on ScannerId.
             If (IsNothing(vScanner.ScannerId) = False) Then
                 Me.internalScanners.Add(vScanner)
-                Me.ComboBox1.Enabled = True
+                Me.ComboBoxSAPAccess.Enabled = True
                 RefreshScanners()
             End If
         End If
@@ -165,7 +165,7 @@ Public Class FormAddService
 
     ''' <summary>
     ''' Clear resets the selection, so the first scanner is selected again. That raises
-    ''' SelectedIndexChanged, which syncs ComboBox1 and the access controls.
+    ''' SelectedIndexChanged, which syncs ComboBoxSAPAccess and the access controls.
     ''' </summary>
     Sub RefreshScanners()
         ListBoxScanner.Items.Clear()
@@ -196,10 +196,7 @@ Public Class FormAddService
         Me.Close()
     End Sub
 
-    ''' <summary>
-    ''' Wired to ButtonBatchInput.Click, not Button3.
-    ''' </summary>
-    Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles ButtonBatchInput.Click
+    Private Sub ButtonBatchInput_Click(sender As System.Object, e As System.EventArgs) Handles ButtonBatchInput.Click
         If (ListBoxScanner.SelectedIndex > -1) Then
             Dim returnScanner As Scanner
             Dim selectedId As String
@@ -269,7 +266,7 @@ Public Class FormAddService
     End Sub
 
     ''' <summary>
-    ''' Setting ComboBox1.SelectedIndex fires ComboBox1_SelectedIndexChanged, which shows the
+    ''' Setting ComboBoxSAPAccess.SelectedIndex fires its SelectedIndexChanged handler, which shows the
     ''' webservice box or the batch input button. Any other access value is shown as batch input.
     ''' </summary>
     Private Sub ListBoxScanner_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ListBoxScanner.SelectedIndexChanged
@@ -277,11 +274,11 @@ Public Class FormAddService
         If (IsNothing(selectedScanner) = False) Then
             Select Case selectedScanner.Access
                 Case EServiceAccess.WebService
-                    Me.ComboBox1.SelectedIndex = 1
+                    Me.ComboBoxSAPAccess.SelectedIndex = 1
                 Case EServiceAccess.BatchInput
-                    Me.ComboBox1.SelectedIndex = 0
+                    Me.ComboBoxSAPAccess.SelectedIndex = 0
                 Case Else
-                    Me.ComboBox1.SelectedIndex = 0
+                    Me.ComboBoxSAPAccess.SelectedIndex = 0
             End Select
         End If
     End Sub
@@ -289,10 +286,10 @@ Public Class FormAddService
     ''' <summary>
     ''' Writes the chosen access back to the selected scanner and swaps the visible controls.
     ''' </summary>
-    Private Sub ComboBox1_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
+    Private Sub ComboBoxSAPAccess_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ComboBoxSAPAccess.SelectedIndexChanged
         Dim selectedScanner = Me.GetSelectedScanner()
         If (IsNothing(selectedScanner) = False) Then
-            Select Case Me.ComboBox1.SelectedIndex
+            Select Case Me.ComboBoxSAPAccess.SelectedIndex
                 Case 1 'Webservice
                     selectedScanner.Access = EServiceAccess.WebService
                     Me.TextBoxWebservice.Visible = True
@@ -346,7 +343,7 @@ Public Class FormAddService
         Me.Close()
     End Sub
 
-    Private Sub Button3_Click_1(sender As System.Object, e As System.EventArgs) Handles Button3.Click
+    Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles Button3.Click
         Dim vLicence As New FormLicence()
         ' response is kept and handed to ServiceInformation on save. The label follows
         ' Lizenz.Licensed, not the result of this call.

@@ -38,7 +38,7 @@ Partial Class FormBatchInput
         Me.btnImportHelp = New System.Windows.Forms.Button()
         Me.btnClose = New System.Windows.Forms.Button()
         Me.Label3 = New System.Windows.Forms.Label()
-        Me.ComboBox1 = New System.Windows.Forms.ComboBox()
+        Me.cmbSapAccess = New System.Windows.Forms.ComboBox()
         Me.Button3 = New System.Windows.Forms.Button()
         CType(Me.gridBDCdata, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
@@ -169,14 +169,14 @@ Partial Class FormBatchInput
         Me.Label3.TabIndex = 15
         Me.Label3.Text = "SAP Access:"
         '
-        'ComboBox1
+        'cmbSapAccess
         '
-        Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox1.FormattingEnabled = True
-        Me.ComboBox1.Location = New System.Drawing.Point(18, 238)
-        Me.ComboBox1.Name = "ComboBox1"
-        Me.ComboBox1.Size = New System.Drawing.Size(121, 21)
-        Me.ComboBox1.TabIndex = 16
+        Me.cmbSapAccess.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmbSapAccess.FormattingEnabled = True
+        Me.cmbSapAccess.Location = New System.Drawing.Point(18, 238)
+        Me.cmbSapAccess.Name = "cmbSapAccess"
+        Me.cmbSapAccess.Size = New System.Drawing.Size(121, 21)
+        Me.cmbSapAccess.TabIndex = 16
         '
         'Button3
         '
@@ -193,7 +193,7 @@ Partial Class FormBatchInput
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(896, 535)
         Me.Controls.Add(Me.Button3)
-        Me.Controls.Add(Me.ComboBox1)
+        Me.Controls.Add(Me.cmbSapAccess)
         Me.Controls.Add(Me.Label3)
         Me.Controls.Add(Me.btnClose)
         Me.Controls.Add(Me.btnImportHelp)
@@ -231,6 +231,6 @@ Partial Class FormBatchInput
     Friend WithEvents btnImportHelp As System.Windows.Forms.Button
     Friend WithEvents btnClose As System.Windows.Forms.Button
     Friend WithEvents Label3 As System.Windows.Forms.Label
-    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbSapAccess As System.Windows.Forms.ComboBox
     Friend WithEvents Button3 As System.Windows.Forms.Button
 End Class

@@ -16,22 +16,20 @@ Public Class FormBatchInput
         End If
 
         If server.IsConnected Then
-            Dim myTable As String = MRegistry.GetGlobalParameter(MRegistry.GlobalParameter.CALL_TRANSACTION_FROM_TABLE)
+            Dim rfcName As String = MRegistry.GetGlobalParameter(MRegistry.GlobalParameter.CALL_TRANSACTION_FROM_TABLE)
 
-            ' The table is removed even when adding it failed.
-            If dataRFC.Add(myTable) Then
-                Dim sapReturn As String
-                sapReturn = dataRFC.SetParamsCALL_TRANSACTION_FROM_TABLE(bdcd, txtValue.Text, "N", "A")
-                lblReturnMsg.Text = sapReturn
+            ' The function is removed even when adding it failed.
+            If dataRFC.Add(rfcName) Then
+                lblReturnMsg.Text = dataRFC.SetParamsCALL_TRANSACTION_FROM_TABLE(bdcd, txtValue.Text, "N", "A")
             End If
-            dataRFC.remove(myTable)
+            dataRFC.remove(rfcName)
         End If
     End Sub
     Public Sub OpenFileDialog()
         OpenFileDialog1.FileName = "*.txt"
         Dim DisplayResults As System.Windows.Forms.DialogResult = OpenFileDialog1.ShowDialog()
         If DisplayResults = System.Windows.Forms.DialogResult.OK Then
-            Invoke(New mdelegate(Sub() bdcd.Clear()))
+            Invoke(New MethodInvoker(Sub() bdcd.Clear()))
             Dim filename As String
             filename = OpenFileDialog1.FileName
             Try
@@ -41,7 +39,7 @@ Public Class FormBatchInput
                     While Not line Is Nothing
                         ' Invoke waits for the UI thread, so InterpretLine reads this line before
                         ' ReadLine reassigns it.
-                        Invoke(New mdelegate(Sub()
+                        Invoke(New MethodInvoker(Sub()
                                                  InterpretLine(line, bdcd)
                                              End Sub))
                         line = sr.ReadLine()
@@ -53,7 +51,7 @@ Public Class FormBatchInput
         End If
         ' The grid is rebuilt even when the dialog is cancelled or reading fails, showing whatever
         ' bdcd holds.
-        Invoke(New mdelegate(Sub() rebuildGrid()))
+        Invoke(New MethodInvoker(Sub() rebuildGrid()))
     End Sub
 
     Private Sub btnImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImport.Click
@@ -118,7 +116,7 @@ Public Class FormBatchInput
         End If
     End Sub
 
-    Private Sub Form1_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormBatchInput_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         ' The folder must exist before RefreshConfigs lists its files.
         Dim configPath As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "TELMEDOR", "ScanGW")
         If Not IO.Directory.Exists(configPath) Then
@@ -137,12 +135,12 @@ Public Class FormBatchInput
 
         If Not String.IsNullOrWhiteSpace(_scanner.SapAccessConfigPath) Then
             Dim scs = Sap.SapConfig.LoadFromFile(_scanner.SapAccessConfigPath)
-            For i = 0 To ComboBox1.Items.Count - 1
+            For i = 0 To cmbSapAccess.Items.Count - 1
                 ' Index i works for sapConfigs only because RefreshConfigs fills it in step with
-                ' ComboBox1. The first profile whose location starts with the saved one, ignoring
+                ' cmbSapAccess. The first profile whose location starts with the saved one, ignoring
                 ' case, wins.
                 If sapConfigs.Item(i).Location.ToString.ToUpper.StartsWith(scs.Location.ToUpper) Then
-                    ComboBox1.SelectedIndex = i
+                    cmbSapAccess.SelectedIndex = i
                     Exit For
                 End If
             Next
@@ -153,14 +151,14 @@ Public Class FormBatchInput
         Dim currentRow As Integer = gridBDCdata.CurrentRowIndex
         ' Without data there is no row to change.
         If currentRow < 0 Then Return
-        Dim sel1 As New frmSelectConversion()
-        sel1.ShowDialog()
-        If sel1.contype <> "-" Then
+        Dim selection As New frmSelectConversion()
+        selection.ShowDialog()
+        If selection.contype <> "-" Then
             ' Column 4 holds the conversion type followed by its regex text. "-" means no
             ' conversion was chosen.
-            gridBDCdata.Item(currentRow, 4) = sel1.contype + sel1.regextxt
+            gridBDCdata.Item(currentRow, 4) = selection.contype + selection.regextxt
         End If
-        sel1.Dispose()
+        selection.Dispose()
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
@@ -180,7 +178,7 @@ Public Class FormBatchInput
     End Sub
 
     ''' <summary>
-    ''' _scanner must be set before the form shows, because Form1_Load reads it. The same scanner
+    ''' _scanner must be set before the form shows, because FormBatchInput_Load reads it. The same scanner
     ''' object is returned, changed in place.
     ''' </summary>
     Public Function ShowDialog(pScanner As Scanner) As Scanner
@@ -206,39 +204,39 @@ Public Class FormBatchInput
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As System.EventArgs) Handles Button3.Click
-        Dim sapA As New FormSapAccess
-        sapA.ShowDialog()
+        Dim frm As New FormSapAccess
+        frm.ShowDialog()
         RefreshConfigs()
     End Sub
 
     Public Sub RefreshConfigs()
         ' Both lists are cleared together to keep their indexes aligned.
         sapConfigs.Clear()
-        ComboBox1.Items.Clear()
+        cmbSapAccess.Items.Clear()
         Dim configFiles() As String = IO.Directory.GetFiles(IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "TELMEDOR", "ScanGW"))
         For i = 0 To configFiles.Length - 1
             If configFiles(i).ToUpper.EndsWith(".SAPC") Then
                 Dim sc = Sap.SapConfig.LoadFromFile(configFiles(i))
-                ComboBox1.Items.Add(sc.SysId & " - " & sc.Suser)
+                cmbSapAccess.Items.Add(sc.SysId & " - " & sc.Suser)
                 sapConfigs.Add(sc)
             End If
         Next
         If Not String.IsNullOrWhiteSpace(_scanner.SapAccessConfigPath) Then
             Dim scs = Sap.SapConfig.LoadFromFile(_scanner.SapAccessConfigPath)
-            For i = 0 To ComboBox1.Items.Count - 1
+            For i = 0 To cmbSapAccess.Items.Count - 1
                 If sapConfigs.Item(i).Location.ToString.ToUpper.StartsWith(scs.Location.ToUpper) Then
-                    ComboBox1.SelectedIndex = i
+                    cmbSapAccess.SelectedIndex = i
                     Exit For
                 End If
             Next
         End If
     End Sub
 
-    Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
+    Private Sub cmbSapAccess_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles cmbSapAccess.SelectedIndexChanged
         ' After Items.Clear the index is -1, so the scanner's profile path stays unchanged. A
         ' selection is stored at once, even if the user quits without saving.
-        If ComboBox1.SelectedIndex > -1 Then
-            _scanner.SapAccessConfigPath = sapConfigs.Item(ComboBox1.SelectedIndex).Location
+        If cmbSapAccess.SelectedIndex > -1 Then
+            _scanner.SapAccessConfigPath = sapConfigs.Item(cmbSapAccess.SelectedIndex).Location
         End If
     End Sub
 End Class

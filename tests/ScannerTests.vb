@@ -106,16 +106,16 @@ Public Class ScannerTests
                                                                          Dim frm = CType(f, FormAddScanner)
                                                                          Dialogs.WaitFor(Function() frm.ButtonAdd.Visible)
                                                                          found.AddRange(frm.ComboBoxScannerId.Items.Cast(Of String))
-                                                                         frm.CheckBox1.Checked = True
-                                                                         frm.TextBox1.Text = "127.0.0.1"
-                                                                         frm.TextBox2.Text = port
-                                                                         frm.TextBox3.Text = ""
+                                                                         frm.CheckBoxManual.Checked = True
+                                                                         frm.TextBoxIpAddress.Text = "127.0.0.1"
+                                                                         frm.TextBoxPort.Text = port
+                                                                         frm.TextBoxScannerName.Text = ""
                                                                          frm.Button1.PerformClick()
-                                                                         named.Add(frm.TextBox3.Text)
+                                                                         named.Add(frm.TextBoxScannerName.Text)
                                                                      End Sub
         Dim pick As Action(Of Form) = Sub(f)
                                           Dim frm = CType(f, FormAddScanner)
-                                          frm.CheckBox1.Checked = False
+                                          frm.CheckBoxManual.Checked = False
                                           frm.ComboBoxScannerId.SelectedIndex = 0
                                           frm.ButtonAdd.PerformClick()
                                       End Sub

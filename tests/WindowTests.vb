@@ -8,10 +8,10 @@ Public Class WindowTests
         Return Sub(f)
                    Dim frm = CType(f, FormAddScanner)
                    Dialogs.WaitFor(Function() frm.ButtonAdd.Visible)
-                   frm.CheckBox1.Checked = True
-                   frm.TextBox1.Text = "127.0.0.1"
-                   frm.TextBox2.Text = "2399"
-                   frm.TextBox3.Text = name
+                   frm.CheckBoxManual.Checked = True
+                   frm.TextBoxIpAddress.Text = "127.0.0.1"
+                   frm.TextBoxPort.Text = "2399"
+                   frm.TextBoxScannerName.Text = name
                    frm.ButtonAdd.PerformClick()
                End Sub
     End Function
@@ -87,7 +87,7 @@ Public Class WindowTests
         Dim files = Directory.GetFiles(folder, "*.sapc")
         Try
             Assert.That(files.Length, [Is].EqualTo(1))
-            Assert.That(frm.ComboBox1.Items.Cast(Of String), [Is].EqualTo({" - " & Sap.SapConfig.LoadFromFile(files(0)).Suser}))
+            Assert.That(frm.cmbSapAccess.Items.Cast(Of String), [Is].EqualTo({" - " & Sap.SapConfig.LoadFromFile(files(0)).Suser}))
             Assert.That({"CARL", "BERT"}, Has.Member(Sap.SapConfig.LoadFromFile(files(0)).Suser))
         Finally
             Array.ForEach(files, AddressOf File.Delete)
