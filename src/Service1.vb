@@ -39,7 +39,7 @@ Public Class Service1
     Private Shared ReadOnly UserInteractive As Boolean = Environment.UserInteractive OrElse (Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not Environment.GetCommandLineArgs()(0).EndsWith("mono-service.exe"))
 
     ''' <summary>
-    ''' Displayname der Servicesnitzstelle, die gerade von ScanGW instanziiert wurde
+    ''' Displayname der Serviceschnittstelle, die gerade von ScanGW instanziiert wurde
     ''' </summary>
     ''' <remarks></remarks>
     Private displayServiceName As String
@@ -66,7 +66,7 @@ Public Class Service1
     End Sub
 
     ''' <summary>
-    ''' Der Eintrumpektpuntk des Programmes. Hier wird unterschieden, ob das Programm als Service in einer Konsole laufen soll oder installiert, konfiguriert oder deinstalliert werden soll
+    ''' Der Einsprungpunkt des Programmes. Hier wird unterschieden, ob das Programm als Service in einer Konsole laufen soll oder installiert, konfiguriert oder deinstalliert werden soll
     ''' </summary>
     ''' <remarks></remarks>
     <MTAThread()> _
@@ -139,12 +139,10 @@ Public Class Service1
                 Else
                     ' if it is, ask whether we want to run as service or just configurate
                     Using FSelection As New FormServiceChoice
-                        ' DialogResult.Yes (6) and No (7) have the same numeric values as
-                        ' MsgBoxResult.Yes and No, which is what makes this comparison work. Any
-                        ' other result ends the program.
-                        Dim result As MsgBoxResult = FSelection.ShowDialog
+                        ' Any other result than Yes or No ends the program.
+                        Dim result As DialogResult = FSelection.ShowDialog
 
-                        If result = MsgBoxResult.Yes Then
+                        If result = DialogResult.Yes Then
                             ' run as service
 
                             ' start console and redirect io
@@ -155,7 +153,7 @@ Public Class Service1
                             scannerservice.TestStartupAndStop(FSelection.Tag)
                             FreeConsole()
 
-                        ElseIf result = MsgBoxResult.No Then
+                        ElseIf result = DialogResult.No Then
                             ' show configuration dialog
                             Dim fconf As New FormConfiguration
                             fconf.ShowDialog()
@@ -248,7 +246,7 @@ Public Class Service1
 
     Private Shared defaultServiceName As String = ""
     ''' <summary>
-    ''' Displayname der Servicesnitzstelle, die gerade von ScanGW instanziiert wurde
+    ''' Displayname der Serviceschnittstelle, die gerade von ScanGW instanziiert wurde
     ''' </summary>
     ''' <remarks>das ist so unzuverlässig!!</remarks>
     Public Shared Function GetDisplayServiceName() As String
@@ -511,8 +509,7 @@ Public Class Service1
                 Return
             End If
 
-            Dim systemInfo As EthSystemDiscoverer.SystemInfo = pSystemInfo
-            Dim _connector As EthSystemConnector = New EthSystemConnector(systemInfo.IPAddress, systemInfo.Port)
+            Dim _connector As EthSystemConnector = New EthSystemConnector(pSystemInfo.IPAddress, pSystemInfo.Port)
             _connector.UserName = "admin"
             _connector.Password = ""
 
@@ -529,7 +526,7 @@ Public Class Service1
 
             Me._connector.Add(_connector)
             Me._system.Add(_system)
-            Me._scannerNames.Add(systemInfo.ToString)
+            Me._scannerNames.Add(pSystemInfo.ToString)
             Me._results.Add(_result)
 
             Log("(eth):Connect successful")
@@ -551,9 +548,7 @@ Public Class Service1
                 Return
             End If
 
-            Dim systemInfo As SerSystemDiscoverer.SystemInfo = pSystemInfo
-
-            Dim _connector As SerSystemConnector = New SerSystemConnector(systemInfo.PortName, systemInfo.Baudrate)
+            Dim _connector As SerSystemConnector = New SerSystemConnector(pSystemInfo.PortName, pSystemInfo.Baudrate)
             Dim _system As DataManSystem = New DataManSystem(_connector)
             _system.DefaultTimeout = 5000
             Dim _resultTypes As ResultTypes = ResultTypes.ReadXml Or ResultTypes.Image Or ResultTypes.ImageGraphics
@@ -567,7 +562,7 @@ Public Class Service1
             Log("(ser):Connect successful")
             Me._connector.Add(_connector)
             Me._system.Add(_system)
-            Me._scannerNames.Add(systemInfo.ToString)
+            Me._scannerNames.Add(pSystemInfo.ToString)
             Me._results.Add(_result)
         Catch ex As Exception
             Log("(ser):Connect failed")
@@ -585,13 +580,13 @@ Public Class Service1
     ''' <remarks></remarks>
     Private Sub _results_ComplexResultArrived(ByVal sender As Object, ByVal e As ResultInfo)
 
-        Dim s As New ServiceInformation(displayServiceName)
-        Dim rC As ResultCollector = CType(sender, Cognex.DataMan.SDK.Utils.ResultCollector)
+        Dim serviceInfo As New ServiceInformation(displayServiceName)
+        Dim collector As ResultCollector = CType(sender, ResultCollector)
         Dim scannerName As String = ""
         ' The collector's position in _results is used as the index into _scannerNames, so both
         ' lists must be appended in the same order. A collector that is not found leaves
         ' scannerName empty.
-        Dim idx As Integer = _results.IndexOf(rC)
+        Dim idx As Integer = _results.IndexOf(collector)
         If idx > -1 AndAlso idx < _scannerNames.Count Then
             scannerName = _scannerNames(idx)
         End If
@@ -599,7 +594,7 @@ Public Class Service1
         ' ReadString is preferred. An empty ReadString falls back to the full_string node of the
         ' result XML, which yields "" if that node is missing or cannot be parsed.
         If (Not String.IsNullOrEmpty(e.ReadString)) Then
-            scanText = CType(e.ReadString, String)
+            scanText = e.ReadString
         Else
             scanText = GetReadStringFromResultXml(e.XmlResult, idx)
         End If
@@ -607,11 +602,11 @@ Public Class Service1
         Dim servicedef As New Scanner
 
         ' get the Scanngw-Service which is to be notified
-        For i = 0 To s.ScannerIds.Count - 1
+        For i = 0 To serviceInfo.ScannerIds.Count - 1
             ' The comparison ignores case. If no id matches, servicedef stays a fresh Scanner, and
             ' its default Access decides which branch below runs, if any.
-            If s.ScannerIds(i).ScannerId.ToUpper = scannerName.ToUpper Then
-                servicedef = s.ScannerIds(i)
+            If serviceInfo.ScannerIds(i).ScannerId.ToUpper = scannerName.ToUpper Then
+                servicedef = serviceInfo.ScannerIds(i)
                 Exit For
             End If
         Next
@@ -653,9 +648,8 @@ Public Class Service1
                     ' get pathnames from the relevant ScanngwService
                     If Not IsNothing(servicedef.SapAccessConfigPath) AndAlso Not IsNothing(servicedef.BatchInputConfigPath) AndAlso File.Exists(servicedef.SapAccessConfigPath) AndAlso File.Exists(servicedef.BatchInputConfigPath) Then
 
-                        Dim bC As New BDC_data
-                        bC = BDC_CollectionSerialized.LoadXML(servicedef.BatchInputConfigPath)
-                        Dim rFC = New ClassRFC()
+                        Dim bdcData As BDC_data = BDC_CollectionSerialized.LoadXML(servicedef.BatchInputConfigPath)
+                        Dim rfc = New ClassRFC()
 
                         ' Any open SAP connection is dropped first so that every scan connects
                         ' with the config of the scanner that produced it.
@@ -663,26 +657,24 @@ Public Class Service1
                             server.Disconnect()
                         End If
 
-                        Dim wName As String = MRegistry.GetGlobalParameter(MRegistry.GlobalParameter.CALL_TRANSACTION_FROM_TABLE)
+                        Dim rfcName As String = MRegistry.GetGlobalParameter(MRegistry.GlobalParameter.CALL_TRANSACTION_FROM_TABLE)
                         Dim config = Sap.SapConfig.LoadFromFile(servicedef.SapAccessConfigPath)
                         server.Connect(config)
 
                         If (server.IsConnected = True) Then
 
                             ' Add an RFC and see if it exists
-                            Dim ifExists As Boolean = rFC.Add(wName)
+                            Dim ifExists As Boolean = rfc.Add(rfcName)
                             ' The transaction is only called when the RFC could be added. It is
                             ' removed again in either case while connected.
                             If ifExists = True Then
-
-                                ' we don't need a Token for CALL_TRANSACTION
-                                Dim Token As String = rFC.SetParamsCALL_TRANSACTION_FROM_TABLE(bC, scanText, "N", "A")
+                                Dim sapReturn As String = rfc.SetParamsCALL_TRANSACTION_FROM_TABLE(bdcData, scanText, "N", "A")
 
                                 Log("Transmission successful.")
-                                Log("Return value: " & Token)
+                                Log("Return value: " & sapReturn)
                             End If 'IfExists
 
-                            rFC.remove(wName)
+                            rfc.remove(rfcName)
                         Else
 
                             Log("Failed: Not connected to Server")
@@ -764,7 +756,7 @@ Public Class Service1
         ' pName is wrapped as the start argument array. ReadLine blocks until Enter is pressed,
         ' and only then does the service stop.
         Me.OnStart(New String() {pName})
-        Dim input = Console.ReadLine()
+        Console.ReadLine()
         Me.OnStop()
     End Sub
 End Class
