@@ -139,7 +139,7 @@ Public Class FormBatchInput
                 ' Index i works for sapConfigs only because RefreshConfigs fills it in step with
                 ' cmbSapAccess. The first profile whose location starts with the saved one, ignoring
                 ' case, wins.
-                If sapConfigs.Item(i).Location.ToString.ToUpper.StartsWith(scs.Location.ToUpper) Then
+                If sapConfigs.Item(i).Location.ToUpper.StartsWith(scs.Location.ToUpper) Then
                     cmbSapAccess.SelectedIndex = i
                     Exit For
                 End If
@@ -224,7 +224,7 @@ Public Class FormBatchInput
         If Not String.IsNullOrWhiteSpace(_scanner.SapAccessConfigPath) Then
             Dim scs = Sap.SapConfig.LoadFromFile(_scanner.SapAccessConfigPath)
             For i = 0 To cmbSapAccess.Items.Count - 1
-                If sapConfigs.Item(i).Location.ToString.ToUpper.StartsWith(scs.Location.ToUpper) Then
+                If sapConfigs.Item(i).Location.ToUpper.StartsWith(scs.Location.ToUpper) Then
                     cmbSapAccess.SelectedIndex = i
                     Exit For
                 End If

@@ -219,13 +219,12 @@ Public Module MRegistry
     Public ReadOnly Property ManualScanners As List(Of Scanner)
         Get
             Try
-                Dim OrganizationKey As RegistryKey = regKey.CreateSubKey("scanner")
+                Dim scannersKey As RegistryKey = regKey.CreateSubKey("scanner")
                 Dim ScannerList As New List(Of Scanner)
-                Dim subkeykeys As String() = OrganizationKey.GetSubKeyNames()
+                Dim subkeykeys As String() = scannersKey.GetSubKeyNames()
                 For Each ScannerID As String In subkeykeys
-                    Dim SubKey As RegistryKey = OrganizationKey.CreateSubKey(ScannerID)
+                    Dim SubKey As RegistryKey = scannersKey.CreateSubKey(ScannerID)
                     Dim IP As Object = SubKey.GetValue("ipaddress")
-                    Dim port As Object = SubKey.GetValue("port")
 
                     ' Entries without an ipaddress value are skipped here, while Scanners returns
                     ' them.
@@ -339,11 +338,11 @@ Public Module MRegistry
     ReadOnly Property WebService(ByVal pScannerName As String) As String
         Get
             Try
-                Dim orgKey As RegistryKey = regKey.CreateSubKey("scanner")
+                Dim scannersKey As RegistryKey = regKey.CreateSubKey("scanner")
                 ' CreateSubKey adds an empty key for an unknown scanner name. That name then
                 ' appears in ScannerIdentifiers and Scanners, but not in ManualScanners, because
                 ' it has no IP address.
-                Dim scanKey As RegistryKey = orgKey.CreateSubKey(pScannerName)
+                Dim scanKey As RegistryKey = scannersKey.CreateSubKey(pScannerName)
 
                 Return CType(scanKey.GetValue("webservice"), String)
 

@@ -310,7 +310,7 @@ Public Class Sap
         End Get
     End Property
 
-    Public ReadOnly Property Connection2() As Object
+    Public ReadOnly Property ConnectionObject() As Object
         Get
             Return _sapconnection
         End Get

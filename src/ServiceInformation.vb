@@ -243,7 +243,7 @@ Public Class ServiceInformation
                 ' WebService.
                 Dim accessobject As Object = scannerkey.GetValue("access")
                 If IsNothing(accessobject) = False Then
-                    newscanner.Access = ConvertServiceAccess(scannerkey.GetValue("access").ToString())
+                    newscanner.Access = ConvertServiceAccess(accessobject.ToString())
                 Else
                     newscanner.Access = EServiceAccess.BatchInput
                 End If
@@ -259,12 +259,12 @@ Public Class ServiceInformation
         If IsNothing(pServiceInformation) = True Then
             Return True
         End If
-        Dim nListet As Boolean = IsNothing(pServiceInformation.LogLevel)
+        Dim nLogLevel As Boolean = IsNothing(pServiceInformation.LogLevel)
         Dim nIds As Boolean = IsNothing(pServiceInformation.ScannerIds)
         Dim nAliasses As Boolean = IsNothing(pServiceInformation.ServiceAlias)
         Dim nNames As Boolean = IsNothing(pServiceInformation.ServiceName)
 
-        If nListet And nIds And nAliasses And nNames = True Then
+        If nLogLevel And nIds And nAliasses And nNames = True Then
             Return True
         End If
 

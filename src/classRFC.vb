@@ -25,7 +25,7 @@ Public Class ClassRFC
 
         Try
             If server.IsConnected = True Then
-                msapRFCC.Connection = server.Connection2
+                msapRFCC.Connection = server.ConnectionObject
                 msapRFC = msapRFCC.Add(strRFCName)
                 msapRFCC.Add(strRFCName)
                 Add = True
@@ -155,8 +155,7 @@ Public Class ClassRFC
             ElseIf FVAL.Substring(0, 7) = "%REGEX%" Then
                 Dim pattern As String = FVAL.Substring(7, FVAL.Length - 7)
                 ' With no match this returns an empty string, not an error.
-                Dim matchStr As String = Text.RegularExpressions.Regex.Match(XValue, pattern).Value
-                Return matchStr
+                Return Text.RegularExpressions.Regex.Match(XValue, pattern).Value
             ElseIf FVAL.Substring(0, 7) = "%REGEX:" Then
                 Dim str = FVAL.Substring(7, FVAL.Length - 7)
                 Dim endnum As Integer = str.IndexOf("%")

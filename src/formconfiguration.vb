@@ -89,9 +89,9 @@ Public Class FormConfiguration
             If services(i).ServiceName.ToUpper.StartsWith("SCANGW") Then
                 ' The entry is built from the display name, and its status is then read through
                 ' the ServiceName it derives, not through services(i).
-                Dim ServiceInfo2 As New ServiceInformation(services(i).DisplayName)
+                Dim listedInfo As New ServiceInformation(services(i).DisplayName)
 
-                Dim sc As New System.ServiceProcess.ServiceController(ServiceInfo2.ServiceName)
+                Dim sc As New System.ServiceProcess.ServiceController(listedInfo.ServiceName)
                 Dim strStatus As String
 
                 ' Pending states such as StartPending or StopPending show as N/A.
@@ -107,8 +107,8 @@ Public Class FormConfiguration
                 End Select
                 ' The row text is the alias, which is what GetCurrentSelectedServiceInformation
                 ' matches against, so both must stay the same.
-                ListViewServices.Items.Add(ServiceInfo2.ServiceAlias).SubItems.Add(strStatus)
-                servicesInformation.Add(ServiceInfo2)
+                ListViewServices.Items.Add(listedInfo.ServiceAlias).SubItems.Add(strStatus)
+                servicesInformation.Add(listedInfo)
                 Serviceanzahl = Serviceanzahl + 1
                 sc.Dispose()
             End If
@@ -171,11 +171,11 @@ Public Class FormConfiguration
 
                     ' An entry without an alias is matched by its ServiceName instead.
                     If IsNothing(servicesInformation(i).ServiceAlias) Then
-                        If ListViewServices.SelectedItems(0).Text.ToString.ToUpper = servicesInformation(i).ServiceName.ToUpper Then
+                        If ListViewServices.SelectedItems(0).Text.ToUpper = servicesInformation(i).ServiceName.ToUpper Then
                             curServiceInformation = servicesInformation(i)
                         End If
                     Else
-                        If ListViewServices.SelectedItems(0).Text.ToString.ToUpper = servicesInformation(i).ServiceAlias.ToUpper Then
+                        If ListViewServices.SelectedItems(0).Text.ToUpper = servicesInformation(i).ServiceAlias.ToUpper Then
                             curServiceInformation = servicesInformation(i)
                         End If
                     End If
