@@ -137,10 +137,11 @@ Public Class ServiceInformation
             pProcess.StartInfo.CreateNoWindow = True
             pProcess.StartInfo.Verb = "runas"
             pProcess.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
-            ' Start does not wait for sc.exe, so the registry is written whether or not the
-            ' service was created, also when the elevation prompt is declined.
+            ' Waits for sc.exe to end, so a created service is listed at once; the registry is written
+            ' whether or not the service was created, also when the elevation prompt is declined.
             Try
                 pProcess.Start()
+                pProcess.WaitForExit()
             Catch ex As System.ComponentModel.Win32Exception
             End Try
             pProcess.Dispose()

@@ -24,12 +24,23 @@ Public Class WindowTests
     <Test>
     Public Sub InstallationInstallsTheFirstService()
         Assert.That(Service1.IsInstalled(), [Is].False)
+        ' An sc.exe ahead of the stand-in on PATH that ends a second later, as a slow one would.
+        Dim oldPath = Environment.GetEnvironmentVariable("PATH")
+        Dim slow = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+        File.WriteAllText(Path.Combine(slow, "sc.exe"), "#!/bin/sh" & vbLf & "sleep 1; PATH=${PATH#*:}; exec sc.exe ""$@""" & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(slow, "sc.exe")).WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", slow & ":" & oldPath)
         Dim info As ServiceInformation
+        Dim installed As Boolean
+        ' Main asks IsInstalled as soon as the installation dialog returns.
         Using d As New Dialogs(Dialogs.Click("Add Scanner"), AddManualScanner("SCN1"), Dialogs.Click("Yes"), Dialogs.Click("Add"))
             info = New FormInstallation().ShowDialog()
+            installed = Service1.IsInstalled()
         End Using
+        Environment.SetEnvironmentVariable("PATH", oldPath)
+        Directory.Delete(slow, True)
         Try
-            Dialogs.WaitFor(Function() Service1.IsInstalled())
+            Assert.That(installed, [Is].True)
             Assert.That(Service1.GetAllServiceNames(), [Is].EqualTo({info.ServiceName}))
             Assert.That(New ServiceInformation(info.ServiceName).ScannerIds.Single().ScannerId, [Is].EqualTo("SCN1").IgnoreCase)
         Finally
